@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ssStatus As System.Windows.Forms.StatusStrip
+    Friend WithEvents mnuMain As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileSelect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents fbdDir As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents tvFolds As System.Windows.Forms.TreeView
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblFoldersCount As System.Windows.Forms.Label
+    Friend WithEvents lblFilesCount As System.Windows.Forms.Label
+    Friend WithEvents ilIcon As System.Windows.Forms.ImageList
+    Friend WithEvents mnuView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewMode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileSepa As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFileExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewModeFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewModeUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewSepa As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuViewRefresh As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpMan As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpSepa As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuHelpAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowFilesFrom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowFilesFromCurDir As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowFilesFromAllSubDir As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cboLastDir As System.Windows.Forms.ComboBox
+    Friend WithEvents lblPath As System.Windows.Forms.Label
+    Friend WithEvents btnSelectDir As System.Windows.Forms.Button
+    Friend WithEvents gbMode As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents picFileOrUsr As System.Windows.Forms.PictureBox
+    Friend WithEvents picFldOrGrp As System.Windows.Forms.PictureBox
+    Friend WithEvents rbGroupsAndUsers As System.Windows.Forms.RadioButton
+    Friend WithEvents rbModeFoldsAndFiles As System.Windows.Forms.RadioButton
+    Friend WithEvents lblTopFolder As System.Windows.Forms.Label
+    Friend WithEvents SplitMain As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitRdnAndFolder As System.Windows.Forms.SplitContainer
+    Friend WithEvents lvRdn0 As System.Windows.Forms.ListView
+    Friend WithEvents SplitTop As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitTopRdnFolder As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents txtRdns As System.Windows.Forms.TextBox
+    Friend WithEvents mnuShowFilesPermOrAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowFilesPerm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowFilesAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowFolders As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+End Class
