@@ -74,7 +74,7 @@ StartRefresh:
         Me.Panel3.BackColor = Color.FromName(COLOR_CONTROL)
         ' The saved mode is read only here, so a change in chkModeFiles takes effect on the next
         ' refresh.
-        Me.mbModeFiles = CBool(oSett.GetSett(MODE_FILES, "0"))
+        Me.mbModeFiles = CBool(oSett.GetSett(MODE_FILES, "1"))
         If Me.mbModeFoldsAndFiles Then
             Me.picFldOrGrp.Image = ilIcon.Images.Item("perm_folders_dis")
             Me.picFileOrUsr.Image = ilIcon.Images.Item("perm_files_dis")
@@ -102,7 +102,7 @@ StartRefresh:
 
         ' Row 0 holds the account name and row 1 the value used as sInFolder. Readers stop at the
         ' first Nothing in row 0.
-        ReDim gArrUsers(1, detUSER_HOLDER)   'Выделение памяти больше необходимого, чтобы потом не делать перевыделение
+        ReDim gArrUsers(1, MAX_USERS)   'Выделение памяти больше необходимого, чтобы потом не делать перевыделение
         GetPermissions(arrDirs, gArrFolds, gArrFiles, " /T ", Me.mbModeFiles, lblStatus, bPermFromMiviRio, True)   'Заполнение массива папок и пользователей
 
         Me.lblFoldersCount.Text = FoldsOrFilesCount("Папок — ", gArrFolds)
@@ -290,7 +290,7 @@ EndOfSub:
         If sCB.Length = 0 Then : sCB = "*"
         End If
 
-        For i = 0 To detUSER_HOLDER
+        For i = 0 To MAX_USERS
             If gArrUsers(0, i) Is Nothing Then : Exit For
             End If
 
@@ -675,7 +675,7 @@ EndOfSub:
         Dim sFilePath As String
         ' The permission is read before the existence check, and the value is used even when the
         ' file is shown without rights.
-        Dim sPerm As String = gArrFiles(i).Item(sUser)
+        Dim sPerm As String = gArrFiles(i).PermByUser(sUser)
         sFilePath = gArrFiles(i).FileName
 
         ' Отрисовываем элемент только при наличии в нем явных видимых прав
@@ -836,6 +836,43 @@ ProgressStatus:
 
         Call modStart.StatusMessage(Me.lblStatus, sbStatus.ToString)
 
+    End Sub
+
+    '
+    ' Заполнение дерева верхней папкой и её подпапками для отметки
+    '
+    Public Sub FillingSubfolders()
+        Call Me.ItemsClear(True, True)
+
+        Dim ndTop As TreeNode = Me.tvFolds.Nodes.Add(mArrLastDir(0), Me.lblTopFolder.Text, Me.FOLD_COLL, Me.FOLD_EXP)
+        Call Me.FolderFont(ndTop)
+
+        Dim arrSubdirs() As String = ArraySubdirs(mArrLastDir(0))
+        If arrSubdirs IsNot Nothing Then
+            Array.Sort(arrSubdirs, StringComparer.OrdinalIgnoreCase)
+            For Each sSubdir As String In arrSubdirs
+                ' С отметкой chkOnlyFoldsAI в дерево попадают только проекты Autodesk Inventor
+                If Me.chkOnlyFoldsAI.Checked AndAlso Not IsInventorProject(sSubdir) Then : Continue For
+                End If
+                Call Me.FolderFont(ndTop.Nodes.Add(sSubdir, System.IO.Path.GetFileName(sSubdir), Me.FOLD_COLL, Me.FOLD_EXP))
+            Next
+        End If
+        ndTop.Expand()
+
+        Call modStart.StatusMessage(Me.lblStatus, CHECK_SUBFOLDS)
+        Call Me.FoldersCount()
+    End Sub
+
+    '
+    ' Имена отмеченных подпапок, по одному в строке
+    '
+    Private Sub TextBoxSubfoldersText()
+        Dim lstNames As New List(Of String)
+        For Each ndSub As TreeNode In Me.tvFolds.Nodes(0).Nodes
+            If ndSub.Checked Then : lstNames.Add(ndSub.Text)
+            End If
+        Next
+        Me.txtSubfolders.Text = String.Join(ControlChars.CrLf, lstNames)
     End Sub
 
     '

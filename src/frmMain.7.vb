@@ -56,6 +56,18 @@ Partial Public Class frmMain
             txtFile.Text = ""
         End If
     End Sub
+    Private Sub mnuShowUsersAttr_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mnuShowUsersAttr.CheckStateChanged
+        ' The name attribute fields show while the menu item is checked.
+        Dim bVisible As Boolean = mnuShowUsersAttr.Checked
+        lblRDN.Visible = bVisible
+        txtRDN.Visible = bVisible
+        lblFamily.Visible = bVisible
+        txtFamily.Visible = bVisible
+        lblDepartment.Visible = bVisible
+        txtDepartment.Visible = bVisible
+        lblTelephone.Visible = bVisible
+        txtTelephone.Visible = bVisible
+    End Sub
     Private Sub FilesEnabled(ByVal bChecked As Boolean)
         ' The checked radio button gets a white background when files are shown and the system
         ' Control colour when they are hidden.
@@ -147,6 +159,45 @@ Partial Public Class frmMain
         Cursor = Cursors.WaitCursor
         Refresh()
         SetPermissions(oEntries, sArrRDN, sTypeOfAccess, bButtonFolder, sFlagSubfolders, mbModeFiles, lblStatus, False, False)
+        Cursor = Cursors.Default
+    End Sub
+    Private Sub AddFoldRDN(ByVal sButtonName As String)
+        AddRDN(sButtonName, True)
+    End Sub
+    Private Sub AddFileRDN(ByVal sButtonName As String)
+        AddRDN(sButtonName, False)
+    End Sub
+    ''' <summary>
+    ''' Gives the accounts checked on tab 1 the button's right on the checked folders (bFolder) or
+    ''' the selected files, reads each changed entry back and returns to tab 0 with those accounts.
+    ''' </summary>
+    Private Sub AddRDN(ByVal sButtonName As String, ByVal bFolder As Boolean)
+        Dim sArrRDN As String() = ArrayCheckedRDN(lvRdn1)
+        If ObjectIsEmpty(sArrRDN, NOT_CHECKED_RDNS) Then Return
+        Dim oEntries() As clsEntry = Nothing
+        If bFolder Then
+            GetCheckedFolds(tvFolds.Nodes(0), oEntries)
+            If ObjectIsEmpty(oEntries, NOT_CHECKED_FOLDS) Then Return
+        Else
+            oEntries = GetSelectedFiles()
+            If ObjectIsEmpty(oEntries, NOT_SELECTED_FILES) Then Return
+        End If
+        Dim sTypeOfAccess As String = sButtonName.Substring(7, 1).ToUpper
+        Dim sFlagSubfolders As String = IIf(sButtonName Like MSK_P, " /T ", "")
+        Cursor = Cursors.WaitCursor
+        Refresh()
+        SetPermissions(oEntries, sArrRDN, sTypeOfAccess, bFolder, sFlagSubfolders, mbModeFiles, lblStatus, True, False)
+        For Each oEntry As clsEntry In oEntries
+            GetPermissios2(oEntry.FullPath, bFolder, sFlagSubfolders, sArrRDN(0))
+        Next
+        tcRDN.SelectedIndex = 0
+        lvRdn0.SelectedItems.Clear()
+        SelectRdns0(sArrRDN)
+        If bFolder Then
+            SetCheckedFolders(oEntries)
+        Else
+            SelectFiles(oEntries)
+        End If
         Cursor = Cursors.Default
     End Sub
     Private Function ArrayCheckedRDN(ByVal lvRdn As ListView) As String()
@@ -245,7 +296,7 @@ Partial Public Class frmMain
             ' List items are keyed by full path. A file not in the list gives Nothing and is
             ' skipped.
             LvItem = lvFiles.Items(arrFiles(i).FullPath)
-            sPerm = arrFiles(i).Item(sRDN)
+            sPerm = arrFiles(i).PermByUser(sRDN)
             If LvItem IsNot Nothing Then
                 With LvItem
                     ' With no rights for sRDN, the file keeps a FILE_E icon when all files are
@@ -453,6 +504,19 @@ Partial Public Class frmMain
             node(0).Checked = True
         Next i
         tvFolds.EndUpdate()
+    End Sub
+    ''' <summary>
+    ''' Makes sTopFold the top folder: first in the recent-folders list (its LastDir keys saved),
+    ''' named above the tree, and with bFillSubfolders its subfolders listed to be checked.
+    ''' </summary>
+    Public Sub TopDirChange(ByVal sTopFold As String, ByVal bFillSubfolders As Boolean)
+        oCbList.ComboBoxTextChange(sTopFold, cboLastDir, mArrLastDir, LAST_DIR, mbNotComboChanged)
+        If mArrLastDir(0).LastIndexOf("\"c) = mArrLastDir(0).Length - 1 Then
+            lblTopFolder.Text = mArrLastDir(0)
+        Else
+            lblTopFolder.Text = System.IO.Path.GetFileName(mArrLastDir(0))
+        End If
+        If bFillSubfolders Then FillingSubfolders()
     End Sub
     Public Sub GetTopDir()
         Dim sPath As String = mArrLastDir(0)

@@ -122,6 +122,8 @@ Partial Public Class frmMain
     Const BREAK_BY_USER As String = "Превано пользователем"
 
     Const MAX_LAST_DIR As Integer = 43
+    ' Строк в раскрывающемся списке последних папок
+    Const COMBO_FOLD_LEN As Integer = 15
 
     Const MAX_MASK_FOLDER As Integer = 38
 
@@ -212,6 +214,16 @@ Partial Public Class frmMain
     Const TEXT_REFRESH As String = "F5 О&бновить"
 
     Dim msWindowSize As String
+
+    ' Заголовки подэлементов списков групп/пользователей и файлов
+    Dim msHeadFamR As String = "Группа или пользователь"
+    Dim msHeadDepaR As String = "Подразделение"
+    Dim msHeadTeleR As String = "Тлф"
+    Dim msHeadFamU As String = "Группа или пользователь"
+    Dim msHeadDepaU As String = "Подразделение"
+    Dim msHeadName As String = "Имя"
+    Dim msHeadSize As String = "Размер"
+    Dim msHeadDateM As String = "Изменен"
 
     Dim msTopDir As String
     Dim mbFilesAll As Boolean
