@@ -42,6 +42,8 @@ Partial Public Class frmMain
         ' numeric.
         With Split(msWindowSize, ",")
             If (.Length = 4) Then
+                ' Manual, so the saved place is kept rather than centred again after Load.
+                Me.StartPosition = FormStartPosition.Manual
                 Me.Left = .GetValue(0)
                 Me.Top = .GetValue(1)
                 Me.Width = .GetValue(2)
@@ -195,5 +197,12 @@ Partial Public Class frmMain
 
     End Sub
 
+    Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Move
+
+        ' Saved in the form Load reads back: "left,top,width,height".
+        If mbLoad Or Me.WindowState <> FormWindowState.Normal Then Exit Sub
+        oSett.SaveSett(WINDOW_SIZE, String.Join(",", Me.Left, Me.Top, Me.Width, Me.Height))
+
+    End Sub
 
 End Class

@@ -702,7 +702,7 @@ Partial Public Class frmMain
             ' Nodes.Item(0) stays valid for callers.
             If .Count = 0 Then
                 Dim sFolder As String = gArrFolds(0).FullPath
-                Dim iPos As Integer = sFolder.LastIndexOf("\"c)
+                Dim iPos As Integer = sFolder.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
                 Dim sFoldEnd As String = ""
                 ' A path ending in "\", such as "D:\", is shown whole. Otherwise only the last
                 ' part is shown, so "D:\Data\Docs" becomes "Docs".

@@ -766,7 +766,7 @@ EndOfSub:
         End If
 
         Dim i As Integer
-        Dim iFrstBS As Integer = gArrFolds(0).FullPath.LastIndexOf("\"c)
+        Dim iFrstBS As Integer = gArrFolds(0).FullPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
 
         Dim sbStatus As New StringBuilder(100)
         Dim sbPath As New StringBuilder
@@ -798,7 +798,7 @@ EndOfSub:
             If arrtvItem Is Nothing Then : GoTo ProgressStatus
             ElseIf arrtvItem.Length > 0 Then : GoTo ProgressStatus
             Else
-                iFrstBS = gArrFolds(i).FullPath.LastIndexOf("\"c)
+                iFrstBS = gArrFolds(i).FullPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
                 sbPath.Remove(0, sbPath.Length).Append(gArrFolds(i).FullPath.Remove(0, iFrstBS + 1))
 
                 Dim sParentDir As String = System.IO.Path.GetDirectoryName(gArrFolds(i).FullPath)

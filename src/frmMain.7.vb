@@ -30,6 +30,7 @@ Partial Public Class frmMain
     Private Const FILE_E As String = "file_E"
     Private Const WINDOW_SIZE As String = "WindowSize"
     Private Const MSK_P As String = "*P"
+    Private Const MANUAL As String = "MiviRio.htm"
 
     Private Sub chkShowFiles_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkShowFiles.CheckStateChanged
         Dim bChecked As Boolean = chkShowFiles.Checked

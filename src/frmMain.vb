@@ -237,7 +237,8 @@ Partial Public Class frmMain
     Dim mbNotComboChanged As Boolean
 
     Dim mbRefresh As Boolean
-    Dim mbLoad As Boolean
+    ' Loading until frmMain_Load ends, so events raised while the form is built are not handled.
+    Dim mbLoad As Boolean = True
 
     Const NO_CHECKED_NAMES As String = "Нет отмеченных имен"
 

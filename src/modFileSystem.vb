@@ -34,7 +34,8 @@ Module modFileSystem
         Dim sb As New System.Text.StringBuilder("MiviRio ")
         sb.Append(Date.Now.ToString).Append("  ")
         sb.Append("cmd.exe").Append(" ").Append(sArg)
-        sb.AppendLine.AppendLine.Append(sText)
+        ' CR LF as in the listing itself, so the snapshot reader finds the blank line after the header.
+        sb.Append(ControlChars.CrLf).Append(ControlChars.CrLf).Append(sText)
         Try
             File.WriteAllText(gffnMiviRio, sb.ToString, oTextEncodind)
         Catch ex As Exception

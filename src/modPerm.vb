@@ -167,13 +167,13 @@ Module modPerm
 
                 Else
                     Dim iIndexCacls As Integer = sHead.IndexOf(CACLS_EXE)
-                    ' The path lies between "Cacls.exe " and the space before the next "/". For
-                    ' the header "Cacls.exe C:\Data /T /C", the start is 10 and the "/" is at 18,
-                    ' so the end is 17 and the path is "C:\Data". With no "/" after it, Substring
-                    ' throws, the empty catch leaves sPerm empty, and the user is told no path was
-                    ' found.
+                    ' The path lies between "Cacls.exe " and the next " /" switch, so a path that
+                    ' itself starts with "/" is kept whole. For the header "Cacls.exe C:\Data /T /C",
+                    ' the start is 10 and " /" is at 17, so the path is "C:\Data". With no switch
+                    ' after it, Substring throws, the empty catch leaves sPerm empty, and the user is
+                    ' told no path was found.
                     Dim iIndPathStart As Integer = iIndexCacls + CACLS_EXE.Length + 1
-                    Dim iIndPathEnd As Integer = sHead.IndexOf("/", iIndPathStart) - 1
+                    Dim iIndPathEnd As Integer = sHead.IndexOf(" /", iIndPathStart)
 
                     Try
                         sPerm = sHead.Substring(iIndPathStart, iIndPathEnd - iIndPathStart)
@@ -502,6 +502,7 @@ Module modPerm
         Dim arrFileNew() As clsEntry = Nothing
 
         Dim sArrPath() As String = {sPathFrom}
+        GetPermissions(sArrPath, arrFoldNew, arrFileNew, " /T ", True, lblStatus, False, False)
 
         If arrFoldNew IsNot Nothing AndAlso arrFoldNew.Length > 0 Then
             lblCopy.Text = COPY_FOLDS
@@ -532,7 +533,7 @@ Module modPerm
             lblCopy.Refresh()
             For i As Integer = 0 To arrFileNew.GetUpperBound(0)
                 Dim sFromFile As String = arrFileNew(i).FullPath
-                arrFileNew(i).FullPath = arrFileNew(i).FullPath.Replace(sPathFrom, sPathFrom)
+                arrFileNew(i).FullPath = arrFileNew(i).FullPath.Replace(sPathFrom, sPathTo)
 
                 Try
                     System.IO.File.Copy(sFromFile, arrFileNew(i).FullPath, bOverwrite)
@@ -613,7 +614,8 @@ Module modPerm
                     If(arrGroupOrUserPerm(0, j).IndexOf(" ") > 0,
                     """" & arrGroupOrUserPerm(0, j) & """",
                              arrGroupOrUserPerm(0, j)))
-                Dim sbPerm As New System.Text.StringBuilder(arrGroupOrUserPerm(I_PERM, j))
+                ' An entry's own rights carry their "fold_"/"file_" prefix, which the utility does not take.
+                Dim sbPerm As New System.Text.StringBuilder(arrGroupOrUserPerm(I_PERM, j).Replace(FOLD_, "").Replace(FILE_, ""))
 
                 Dim sbArg As New System.Text.StringBuilder
                 sbArg.Append(sbCmdCacls)
