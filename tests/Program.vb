@@ -48,4 +48,41 @@ Friend Module Program
         Application.DoEvents()
         Return Main
     End Function
+
+    ''' <summary>Runs the action and returns the text of the message box it shows ("" when none), closing it.</summary>
+    Friend Function MessageOf(ByVal oAction As Action) As String
+        Dim sText As String = ""
+        Dim oTimer As New Timer With {.Interval = 100}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If oForm.GetType.Name <> "MessageBoxForm" Then Continue For
+                                        sText = CStr(oForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm))
+                                        oForm.Close()
+                                        Exit For
+                                    Next
+                                End Sub
+        oTimer.Start()
+        oAction()
+        oTimer.Stop()
+        Return sText
+    End Function
+
+    ''' <summary>What the Cacls stand-in lists for sPath (with /T, the tree), with paths shown from sPath on.</summary>
+    Friend Function Cacls(ByVal sPath As String, Optional ByVal sArgs As String = "/C") As String
+        Dim oInfo As New Diagnostics.ProcessStartInfo("Cacls.exe", """" & sPath & """ " & sArgs) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True,
+            .StandardOutputEncoding = Text.Encoding.GetEncoding(866)}
+        Using oProcess As Diagnostics.Process = Diagnostics.Process.Start(oInfo)
+            Return oProcess.StandardOutput.ReadToEnd
+        End Using
+    End Function
+
+    ''' <summary>Checks the tree node of sPath and the account sName, as a user does, and presses the button.</summary>
+    Friend Sub PressRight(ByVal f As frmMain, ByVal sName As String, ByVal sPath As String, ByVal oButton As Button)
+        For Each oItem As ListViewItem In f.lvRdn0.Items
+            oItem.Checked = (oItem.Name = sName)
+        Next
+        f.tvFolds.Nodes.Find(sPath, True)(0).Checked = True
+        oButton.PerformClick()
+    End Sub
 End Module
