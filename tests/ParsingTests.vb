@@ -1,11 +1,7 @@
 Imports MiviRio
 
 Public Class ParsingTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Global.MiviRio.My.MyProject.Forms.frmMain = Nothing
-    End Sub
+    Inherits FormTest
 
     <Fact>
     Public Sub AccountLinesGiveNameDomainAndRight()

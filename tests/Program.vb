@@ -4,6 +4,15 @@ Imports MiviRio
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+''' <summary>Each test starts its own main window; this closes it.</summary>
+Public MustInherit Class FormTest
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Global.MiviRio.My.MyProject.Forms.frmMain = Nothing
+    End Sub
+End Class
+
 Friend Module Program
     Friend ReadOnly Property Main As frmMain
         Get

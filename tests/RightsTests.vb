@@ -1,14 +1,10 @@
 Imports MiviRio
 
 Public Class RightsTests
-    Implements IDisposable
+    Inherits FormTest
 
     Private ReadOnly Domain As String = Environment.UserDomainName
     Private sTopDir As String
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Global.MiviRio.My.MyProject.Forms.frmMain = Nothing
-    End Sub
 
     Private Shared Sub Shell(ByVal sCommand As String, ByVal sArgs As String)
         Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(sCommand, sArgs) With {.UseShellExecute = False}).WaitForExit()
