@@ -4,18 +4,18 @@ Public Class clsSettings
 
     Private Declare Function WritePrivateProfileString Lib "kernel32" _
         Alias "WritePrivateProfileStringA" _
-        (ByVal lpApplicationName As String, _
-            ByVal lpKeyName As String, ByVal lpString As String, _
-            ByVal lpFileName As String) As Integer
+        (<MarshalAs(UnmanagedType.LPStr)> ByVal lpApplicationName As String, _
+            <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String, _
+            <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
     Private Declare Function GetPrivateProfileString Lib "kernel32" _
         Alias "GetPrivateProfileStringA" _
-        (ByVal lpApplicationName As String, _
-            ByVal lpKeyName As String, _
-            ByVal lpDefault As String, _
+        (<MarshalAs(UnmanagedType.LPStr)> ByVal lpApplicationName As String, _
+            <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+            <MarshalAs(UnmanagedType.LPStr)> ByVal lpDefault As String, _
             ByVal lpReturnedString As String, _
             ByVal nSize As Integer, _
-            ByVal lpFileName As String) As Integer
+            <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
     Private Const SETTS As String = "Settings"
 

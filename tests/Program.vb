@@ -22,7 +22,7 @@ Friend Module Program
 
     ''' <summary>A new empty folder for one test; the settings file and the Cacls store live in it.</summary>
     Friend Function NewWorkDir() As String
-        Dim sDir As String = Path.Combine(Path.GetTempPath(), "mivirio-" & Guid.NewGuid.ToString("N"))
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "мивирио-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(sDir)
         gsAppDir = sDir
         gsAppVer = "1.05"

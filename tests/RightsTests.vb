@@ -14,9 +14,9 @@ Public Class RightsTests
         Return Path.Combine(sTopDir, "Sub One")
     End Function
 
-    ''' <summary>Top: "Sub One" (Deep, notes), Проект (план.doc, mode 750), b.txt; group staff; all read.</summary>
+    ''' <summary>Top: "Sub One" (Deep, notes, отчёт.rtf), Проект (план.doc, mode 750), b.txt; group staff; all read.</summary>
     Private Function Refreshed(Optional ByVal sStore As String = "") As frmMain
-        sTopDir = NewTree(Path.Combine(NewWorkDir(), "Top"), "Sub One/Deep", "Sub One/notes!", "Проект/план.doc", "b.txt")
+        sTopDir = NewTree(Path.Combine(NewWorkDir(), "Top"), "Sub One/Deep", "Sub One/notes!", "Sub One/отчёт.rtf", "Проект/план.doc", "b.txt")
         File.WriteAllText(Environment.GetEnvironmentVariable("CACLS_STORE"), sStore.Replace("%TOP%", sTopDir))
         Shell("chgrp", "-R staff """ & sTopDir & """")
         Shell("chmod", "750 """ & Path.Combine(sTopDir, "Проект") & """")
@@ -58,7 +58,7 @@ Public Class RightsTests
             oFiles.Add(oEntry.FullPath.Substring(sTopDir.Length))
         Next
         oFiles.Sort(StringComparer.Ordinal)
-        Assert.Equal({"/Sub One/notes", "/b.txt", "/Проект/план.doc"}, oFiles)
+        Assert.Equal({"/Sub One/notes", "/Sub One/отчёт.rtf", "/b.txt", "/Проект/план.doc"}, oFiles)
         Assert.Equal("file_C", gArrFiles(0)(Environment.UserName))
         Assert.StartsWith("MiviRio ", File.ReadAllText(gffnMiviRio))
         Assert.Contains("cmd.exe /C Cacls.exe " & sTopDir & " /T /C", File.ReadAllText(gffnMiviRio))
