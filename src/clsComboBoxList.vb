@@ -70,7 +70,7 @@ Public Class clsComboBoxList
         For i As Int32 = 0 To iUBound
             If Not arrItem(i) Is Nothing AndAlso arrItem(i).Length > 0 Then
                 For k As Int32 = i + 1 To iUBound
-                    If arrItem(k).Length > 0 AndAlso arrItem(i).Equals(arrItem(k), StringComparison.CurrentCultureIgnoreCase) Then arrItem(k) = ""
+                    If Not arrItem(k) Is Nothing AndAlso arrItem(k).Length > 0 AndAlso arrItem(i).Equals(arrItem(k), StringComparison.CurrentCultureIgnoreCase) Then arrItem(k) = ""
                 Next
             End If
         Next

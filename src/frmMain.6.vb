@@ -353,10 +353,9 @@ EndOfSub:
                     Dim sTelephone As String = TelephoneByRDN(gArrUsers(0, i))
 
                     If Me.lvRdn0.Items.Count > 0 Then
-                        ' Searches subitems too, from the first item. A match only gets its icon
-                        ' updated, so an account whose family text is already shown is not added
-                        ' again.
-                        itFam = Me.lvRdn0.FindItemWithText(sFamily, True, 0)
+                        ' The account's own row is found by its name, the item key. A match only
+                        ' gets its icon updated, so an account already shown is not added again.
+                        itFam = Me.lvRdn0.Items.Item(gArrUsers(0, i))
                     Else : itFam = Nothing
                     End If
 
@@ -486,6 +485,7 @@ EndOfSub:
 
         Dim ndCur As TreeNode = Me.tvFolds.SelectedNode
         Dim sFullPath As String
+        Dim sNodeDir As String
         Dim sFullDirName As String
         Dim sbStatus As New StringBuilder(100)
 
@@ -512,6 +512,9 @@ EndOfSub:
         ' This is the upper bound of gArrFiles, not a user count.
         iUsers = gArrFiles.GetUpperBound(0)
         sFullPath = ndCur.Name
+        ' The node path with one separator at its end, so a sibling that only starts with the same
+        ' name does not count as below it.
+        sNodeDir = sFullPath.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
         iNodeNameLen = sFullPath.Length
         bSubDirs = Me.rbAllSubDir.Checked
 
@@ -565,8 +568,8 @@ EndOfSub:
                         End If
 
                         If bSubDirs Then
-                            ' Prefix match: the file's directory must start with the node path.
-                            If gArrFiles(i).FullDirName.IndexOf(sFullPath) <> 0 Then : Continue For
+                            ' The file's directory must be the node path or lie below it.
+                            If (gArrFiles(i).FullDirName & IO.Path.DirectorySeparatorChar).IndexOf(sNodeDir) <> 0 Then : Continue For
                             End If
                             ' AddFile advances iFilesCount only when it adds an item, so the count
                             ' covers added files only.
@@ -604,7 +607,7 @@ EndOfSub:
                     End If
                     sFullDirName = gArrFiles(i).FullDirName
 
-                    If bSubDirs Then : bFolder = sFullDirName.IndexOf(sFullPath) = 0
+                    If bSubDirs Then : bFolder = (sFullDirName & IO.Path.DirectorySeparatorChar).IndexOf(sNodeDir) = 0
                     Else : bFolder = sFullDirName.CompareTo(sFullPath) = 0
                     End If
 
@@ -743,7 +746,7 @@ EndOfSub:
             Case FILE_W : Return "  2"
             Case FILE_R : Return "  3"
             Case FILE_N : Return "  4"
-            Case FILE_N : Return "  5"
+            Case FILE_E : Return "  5"
             Case FILE_Q : Return "  6"
 
             Case Else : Return "  7"

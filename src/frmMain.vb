@@ -84,9 +84,9 @@ Partial Public Class frmMain
     Const ADMINS_E As String = "ADMINISTRATORS"
     Const OWNER_R As String = "СОЗДАТЕЛЬ-ВЛАДЕЛЕЦ"
     Const OWNER_E As String = "CREATOR OWNER"
-    Const USERS_R As String = "ПЛЬЗОВАТЕЛИ"
+    Const USERS_R As String = "ПОЛЬЗОВАТЕЛИ"
     Const USERS_E As String = "USERS"
-    Const POWER_USERS_R As String = "ОПЫТНЫЕ ПЛЬЗОВАТЕЛИ"
+    Const POWER_USERS_R As String = "ОПЫТНЫЕ ПОЛЬЗОВАТЕЛИ"
     Const POWER_USERS_E As String = "POWER USERS"
     Const GUESTS_R As String = "ГОСТИ"
     Const GUESTS_E As String = "GUESTS"
@@ -246,7 +246,7 @@ Partial Public Class frmMain
     ''' Only one window in the system can be locked at a time. Every lock needs a matching unlock,
     ''' or the window stays without repaints.
     ''' </summary>
-    Private Declare Ansi Function LockWindowUpdate Lib "user32" (ByRef hwndLock As Integer) As Integer
+    Private Declare Ansi Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Integer) As Integer
     ''' <summary>
     ''' Blocks the calling thread. Called on the UI thread, the form neither repaints nor responds
     ''' to input for the whole interval.

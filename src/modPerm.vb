@@ -242,6 +242,9 @@ Module modPerm
                     .StartInfo = oProcessStartInfo
                     .EnableRaisingEvents = True
                     .Start()
+                    ' Standard error is drained in the background, so many error lines cannot fill
+                    ' its pipe and stop the utility before its listing ends.
+                    .BeginErrorReadLine()
                     Dim clsResult As System.IO.StreamReader = .StandardOutput
                     Dim sResult As String = clsResult.ReadToEnd
                     ' Only the first path passes its command line on; later paths pass an empty
@@ -250,6 +253,9 @@ Module modPerm
                     ' back.
                     If i > 0 Then sbArg.Remove(0, sbArg.Length)
                     AccessRightFromTxt(sResult, arrPath(i), sbArg.ToString, arrFold, arrFile, iFoldsCount, iFilesCount, bModeFiles, bToBP, bPermFromBP, lblStatus)
+                    ' Waiting also lets the error reader finish before the process is released.
+                    .WaitForExit()
+                    .Dispose()
                 End With
             Next
         End If
@@ -344,6 +350,8 @@ Module modPerm
                                 Dim lTrim As Integer = arrLines(j2).Length - arrLines(j2).TrimStart.Length
                                 logFoldOrFile.Remove(0, logFoldOrFile.Length)
                                 logFoldOrFile.Append(pt).Append(arrLines(0).Substring(0, lTrim - pt.Length - 1))
+                                ' Drops the child path and one space, as for a known account below.
+                                arrLines(0) = arrLines(0).Substring(lTrim - pt.Length)
                                 Exit For
                             End If
                         End If
@@ -637,6 +645,7 @@ Module modPerm
                     .Start()
                     ' Waiting keeps the calls in order and finished before the read-back.
                     .WaitForExit()
+                    .Dispose()
                 End With
             Next
 

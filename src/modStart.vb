@@ -235,16 +235,16 @@ Module modStart
 
         ' A quoted executable path ends at the first quote followed by a space; without quotes the
         ' argument starts after the first space. Example: "C:\A B\MiviRio.exe" D:\Data gives
-        ' gsCmdArg = D:\Data. Leading blanks are trimmed, and with no argument gsCmdArg stays
-        ' empty.
+        ' gsCmdArg = D:\Data. Blanks and enclosing quotes are trimmed, and with no argument gsCmdArg
+        ' stays empty.
         Dim sCmdLine As String = Environment.CommandLine
         ' One quote?
         If sCmdLine Like """*?*"" *?*" Then
             Dim iPos As Integer = sCmdLine.IndexOf(""" ")
-            gsCmdArg = sCmdLine.Substring(iPos + 2).TrimStart
-        ElseIf sCmdLine Like "* *?*" Then
+            gsCmdArg = sCmdLine.Substring(iPos + 2).Trim.Trim(""""c)
+        ElseIf sCmdLine Like "[!""]* *?*" Then
             Dim iPos As Integer = sCmdLine.IndexOf(S1)
-            gsCmdArg = sCmdLine.Substring(iPos + 1).TrimStart
+            gsCmdArg = sCmdLine.Substring(iPos + 1).Trim.Trim(""""c)
         End If
         ' The test is greater than zero, so the switch matches anywhere after the start of the
         ' line, in any case. Uninstall mode never opens the main window.
@@ -313,19 +313,19 @@ Module modStart
 
     Public Function IsRunPravdosFromConextMenu() As Boolean
         '       Проверка наличия пункта контекстного меню БрагинПравдос...
-        Dim sCommand As String = gsAppPath & S_PROC_1
+        Dim sCommand As String = """" & gsAppPath & """" & S_PROC_1
         Dim sReturnedCommand As String
         Dim oKeyReg As Microsoft.Win32.RegistryKey
 
         ' The entry counts only if both default values match exactly: the menu text, and this
-        ' executable's path followed by " %1". A copy run from another folder gets False.
+        ' executable's path in quotes followed by " %1". A copy run from another folder gets False.
         oKeyReg = Registry.ClassesRoot.OpenSubKey(KEY_FOLDER_SHELL_BP, False)
         If oKeyReg Is Nothing Then
             Return False
         End If
         '       Проверка наличия значения "БрагинПравдос..."
         sReturnedCommand = oKeyReg.GetValue(NS)
-        If sReturnedCommand.Equals(MENU_BP) = False Then
+        If MENU_BP.Equals(sReturnedCommand) = False Then
             Return False
         End If
 
@@ -333,9 +333,9 @@ Module modStart
         If oKeyReg Is Nothing Then
             Return False
         End If
-        '       Проверка наличия значения "C:\Teldenex\Soft\MiviRio.exe %1"
+        '       Проверка наличия значения "C:\Teldenex\Soft\MiviRio.exe" %1
         sReturnedCommand = oKeyReg.GetValue(NS)
-        If sReturnedCommand.Equals(sCommand) = False Then
+        If sCommand.Equals(sReturnedCommand) = False Then
             Return False
         End If
 
@@ -350,12 +350,12 @@ Module modStart
     '                       MiviRio
     '                           (Default) = "БрагинПравдос..."
     '                           command
-    '                               (Default) = "C:\Teldenex\Soft\MiviRio.exe %1"
+    '                               (Default) = "C:\Teldenex\Soft\MiviRio.exe" %1
     Public Function AddPravdosToContextMenu() As Boolean
         Dim oKeyReg As Microsoft.Win32.RegistryKey
         Dim oKeyRegShell As Microsoft.Win32.RegistryKey
         Dim oKeyRegKeyBP As Microsoft.Win32.RegistryKey
-        Dim sCommand As String = gsAppPath & S_PROC_1
+        Dim sCommand As String = """" & gsAppPath & """" & S_PROC_1
 
         ' Opened writable. Returns False when Folder\shell cannot be opened.
         oKeyRegShell = Registry.ClassesRoot.OpenSubKey(KEY_FOLDER_SHELL, True)

@@ -14,9 +14,9 @@ Public Class RightsTests
         Return Path.Combine(sTopDir, "Sub One")
     End Function
 
-    ''' <summary>Top: "Sub One" (Deep, notes, отчёт.rtf), Проект (план.doc, mode 750), b.txt; group staff; all read.</summary>
+    ''' <summary>Top: "Sub One" (Deep, notes, отчёт.rtf), "Sub One2" (c.txt), Проект (план.doc, mode 750), b.txt; group staff; all read.</summary>
     Private Function Refreshed(Optional ByVal sStore As String = "") As frmMain
-        sTopDir = NewTree(Path.Combine(NewWorkDir(), "Top"), "Sub One/Deep", "Sub One/notes!", "Sub One/отчёт.rtf", "Проект/план.doc", "b.txt")
+        sTopDir = NewTree(Path.Combine(NewWorkDir(), "Top"), "Sub One/Deep", "Sub One/notes!", "Sub One/отчёт.rtf", "Sub One2/c.txt", "Проект/план.doc", "b.txt")
         File.WriteAllText(Environment.GetEnvironmentVariable("CACLS_STORE"), sStore.Replace("%TOP%", sTopDir))
         Shell("chgrp", "-R staff """ & sTopDir & """")
         Shell("chmod", "750 """ & Path.Combine(sTopDir, "Проект") & """")
@@ -34,8 +34,9 @@ Public Class RightsTests
 
     <Fact>
     Public Sub ReadingListsAccountsFoldersAndFiles()
-        ' A path edited before keeps the store's list.
-        Dim f As frmMain = Refreshed("%TOP%/Sub One/Deep" & vbTab & Domain & "\petrov:F" & vbTab & "Everyone:W" & vbLf)
+        ' A path edited before keeps the store's list; its first account is new, and one name starts another.
+        Dim f As frmMain = Refreshed("%TOP%/Sub One/Deep" & vbTab & Domain & "\petrov:F" & vbTab & "Everyone:W" & vbTab &
+                                     Domain & "\ivanov:R" & vbTab & Domain & "\ivan:R" & vbTab & "Пользователи:R" & vbLf)
         Dim sDeep As String = Path.Combine(Sub1, "Deep")
 
         Dim oNames As New List(Of String)
@@ -46,6 +47,10 @@ Public Class RightsTests
         Assert.Contains("staff", oNames)
         Assert.Contains("Everyone", oNames)
         Assert.Contains("petrov", oNames)
+        Assert.Contains("ivanov", oNames)
+        Assert.Contains("ivan", oNames)
+        Assert.Equal(Domain, f.lvRdn0.Items("petrov").SubItems(3).Text)
+        Assert.StartsWith("group", f.lvRdn0.Items("Пользователи").ImageKey)
         Assert.Equal("Deep", f.tvFolds.Nodes.Find(sDeep, True)(0).Text)
         Assert.Equal("Проект", f.tvFolds.Nodes.Find(Path.Combine(sTopDir, "Проект"), True)(0).Text)
         Assert.Equal("fold_F", Fold(sTopDir)(Environment.UserName))
@@ -58,10 +63,21 @@ Public Class RightsTests
             oFiles.Add(oEntry.FullPath.Substring(sTopDir.Length))
         Next
         oFiles.Sort(StringComparer.Ordinal)
-        Assert.Equal({"/Sub One/notes", "/Sub One/отчёт.rtf", "/b.txt", "/Проект/план.doc"}, oFiles)
+        Assert.Equal({"/Sub One/notes", "/Sub One/отчёт.rtf", "/Sub One2/c.txt", "/b.txt", "/Проект/план.doc"}, oFiles)
         Assert.Equal("file_C", gArrFiles(0)(Environment.UserName))
         Assert.StartsWith("MiviRio ", File.ReadAllText(gffnMiviRio))
         Assert.Contains("cmd.exe /C Cacls.exe " & sTopDir & " /T /C", File.ReadAllText(gffnMiviRio))
+
+        ' With subfolders, a folder's files are its own and those below it, not a sibling's.
+        f.rbAllSubDir.Checked = True
+        f.lvRdn0.Items("Everyone").Selected = True
+        f.tvFolds.SelectedNode = f.tvFolds.Nodes.Find(Sub1, True)(0)
+        Dim oListed As New List(Of String)
+        For Each oItem As ListViewItem In f.lvFiles.Items
+            oListed.Add(oItem.Name.Substring(sTopDir.Length))
+        Next
+        oListed.Sort(StringComparer.Ordinal)
+        Assert.Equal({"/Sub One/notes", "/Sub One/отчёт.rtf"}, oListed)
     End Sub
 
     <Fact>

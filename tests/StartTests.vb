@@ -22,6 +22,24 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub FolderWithSpacesOnTheCommandLineOpens()
+        Dim sWork As String = NewWorkDir()
+        Dim sTopDir As String = NewTree(Path.Combine(sWork, "My Data"))
+        For Each sFile As String In Directory.GetFiles(Path.GetDirectoryName(GetType(frmMain).Assembly.Location))
+            If Path.GetFileName(sFile) <> "MiviRio.ini" Then File.Copy(sFile, Path.Combine(sWork, Path.GetFileName(sFile)))
+        Next
+
+        Dim oInfo As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(sWork, "MiviRio.exe") & """ """ & sTopDir & """") With {.UseShellExecute = False}
+        Using oProcess As Diagnostics.Process = Diagnostics.Process.Start(oInfo)
+            ' The program keeps the folder it opens as the first recent folder.
+            Do Until oSett.GetSett("LastDir0", "") = sTopDir OrElse oProcess.WaitForExit(200) OrElse Date.Now > oProcess.StartTime.AddSeconds(30)
+            Loop
+            If Not oProcess.HasExited Then oProcess.Kill()
+        End Using
+        Assert.Equal(sTopDir, oSett.GetSett("LastDir0", ""))
+    End Sub
+
+    <Fact>
     Public Sub CheckingSubfoldersListsTheirNames()
         Dim sTopDir As String = NewTree(Path.Combine(NewWorkDir(), "Top"), "Alpha", "Beta", "Gamma")
         Dim f As frmMain = Start(sTopDir)

@@ -24,6 +24,11 @@ Public Class UiTests
         Assert.Equal({sTopDir}, f.cboLastDir.Items.Cast(Of String))
         Assert.Equal("", oSett.GetSett("LastDir1", "x"))
         Assert.Equal({sTopDir}, Start().cboLastDir.Items.Cast(Of String))
+
+        ' An unset slot is passed over when later repeats are blanked.
+        Dim sSlots() As String = {sTopDir, Nothing, sTopDir.ToUpper}
+        Call New clsComboBoxList().RemoveRepitItems(sSlots)
+        Assert.Equal({sTopDir, Nothing, ""}, sSlots)
     End Sub
 
     <Fact>
@@ -129,6 +134,25 @@ Public Class UiTests
 
         Assert.True(Main.lvFiles.GridLines)
         Assert.True(Start().lvFiles.GridLines)
+    End Sub
+
+    <Fact>
+    Public Sub MenuEntryOptionRegistersTheQuotedProgramPath()
+        NewWorkDir()
+        Start()
+        gbIni = False
+        gsAppPath = Path.Combine(gsAppDir, "Мои программы", "MiviRio.exe")
+        Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Folder\shell").Close()
+        Dim oOptions As New frmOptions
+        oOptions.Show()
+        oOptions.chkRunFromMenu.Checked = True
+        oOptions.btnOK.PerformClick()
+
+        Using oKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\shell\MiviRio\Command")
+            Assert.Equal("""" & gsAppPath & """ %1", oKey.GetValue(""))
+        End Using
+        Assert.True(IsRunPravdosFromConextMenu())
+        Assert.True(DeletePravdosFromContextMenu())
     End Sub
 
     <Fact>
