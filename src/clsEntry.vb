@@ -61,8 +61,8 @@ Public Class clsEntry
         Get
             If ArrGrUsPerm.Length > 0 Then
                 For i As Int32 = 0 To ArrGrUsPerm.GetUpperBound(1)
-                    If ArrGrUsPerm(0, i).Equals(sUser) = True Then
-                        Return ArrGrUsPerm(2, i)
+                    If ArrGrUsPerm(I_USER, i).Equals(sUser) = True Then
+                        Return ArrGrUsPerm(I_PERM, i)
                     End If
                 Next
             End If
@@ -76,8 +76,8 @@ Public Class clsEntry
                 For i As Int32 = 0 To ArrGrUsPerm.GetUpperBound(1)
                     ' The permission is matched in row 2, but the name returned comes from row 1,
                     ' not row 0.
-                    If ArrGrUsPerm(2, i).Equals(sPerm) = True Then
-                        Return ArrGrUsPerm(1, i)
+                    If ArrGrUsPerm(I_PERM, i).Equals(sPerm) = True Then
+                        Return ArrGrUsPerm(I_FOLD, i)
                     End If
                 Next
             End If
@@ -88,7 +88,7 @@ Public Class clsEntry
         Get
             If ArrGrUsPerm.Length > 0 Then
                 For i As Int32 = 0 To ArrGrUsPerm.GetUpperBound(1)
-                    If ArrGrUsPerm(0, i).Equals(sUser) = True Then
+                    If ArrGrUsPerm(I_USER, i).Equals(sUser) = True Then
                         Return True
                     End If
                 Next

@@ -22,25 +22,25 @@ Partial Public Class frmMain
     End Sub
 
     'Прочети последната папка и масив от масиви
-    Private mArrLastDir(43) As String
+    Private mArrLastDir(MAX_LAST_DIR) As String
 
     'Данни за филтрите
     'Текущи масиви за маски филтри
-    Private mArrMaskFolder(38) As String
+    Private mArrMaskFolder(MAX_MASK_FOLDER) As String
     ''' <summary>
     ''' Indexes 0 to 38, so 39 masks, the same bound as the folder masks.
     ''' </summary>
-    Private mArrMaskFile(38) As String
-    Private mArrMaskUser(38) As String
+    Private mArrMaskFile(MAX_MASK_FILE) As String
+    Private mArrMaskUser(MAX_MASK_USER) As String
 
     'Данни за списъците папки и файлове
     'Масив и номерация за папки и файлове
-    Private mArrDir(1000000) As String
+    Private mArrDir(MAX_FOLDS) As String
     ''' <summary>
     ''' Upper bound 1000000 gives 1,000,001 slots, allocated with each form; the references alone
     ''' take about 8 MB per array in a 64-bit process.
     ''' </summary>
-    Private mArrFile(1000000) As String
+    Private mArrFile(MAX_FILES) As String
 
     'Критерий за група, потребител, папки, файлов,
     Private mbViewGroups As Boolean = False

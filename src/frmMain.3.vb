@@ -88,9 +88,9 @@ Partial Public Class frmMain
             .MaxDropDownItems = COMBO_FOLD_LEN
             .Items.Clear()
 
-            For li_0 As Integer = 0 To MAX_LAST_DIR
-                If mArrLastDir(li_0).Length > 0 Then
-                    .Items.Add(mArrLastDir(li_0))
+            For i As Integer = 0 To MAX_LAST_DIR
+                If mArrLastDir(i).Length > 0 Then
+                    .Items.Add(mArrLastDir(i))
                 End If
             Next
 
@@ -114,11 +114,10 @@ Partial Public Class frmMain
             ' Mask lists show five rows fewer than the recent-folder list.
             .MaxDropDownItems = COMBO_FOLD_LEN - 5
             .Items.Clear()
-            ' Reads entries 0 to 38, so each mask array needs at least 39 elements; empty entries
-            ' are skipped.
-            For li_0 As Integer = 0 To 38
-                If mArrMaskUser(li_0).Length > 0 Then
-                    .Items.Add(mArrMaskUser(li_0))
+            ' Empty entries are skipped.
+            For i As Integer = 0 To MAX_MASK_USER
+                If mArrMaskUser(i).Length > 0 Then
+                    .Items.Add(mArrMaskUser(i))
                 End If
             Next
 
@@ -129,9 +128,9 @@ Partial Public Class frmMain
         With cboMaskFolder
             .MaxDropDownItems = COMBO_FOLD_LEN - 5
             .Items.Clear()
-            For li_0 As Integer = 0 To 38
-                If mArrMaskFolder(li_0).Length > 0 Then
-                    .Items.Add(mArrMaskFolder(li_0))
+            For i As Integer = 0 To MAX_MASK_FOLDER
+                If mArrMaskFolder(i).Length > 0 Then
+                    .Items.Add(mArrMaskFolder(i))
                 End If
             Next
 
@@ -141,9 +140,9 @@ Partial Public Class frmMain
         With cboMaskFile
             .MaxDropDownItems = COMBO_FOLD_LEN - 5
             .Items.Clear()
-            For li_0 As Integer = 0 To 38
-                If mArrMaskFile(li_0).Length > 0 Then
-                    .Items.Add(mArrMaskFile(li_0))
+            For i As Integer = 0 To MAX_MASK_FILE
+                If mArrMaskFile(i).Length > 0 Then
+                    .Items.Add(mArrMaskFile(i))
                 End If
             Next
 

@@ -185,9 +185,9 @@ Partial Public Class frmMain
         ' Заполняем аттрибуты в RDN в поля ввода
         txtRDN.Text = oRDN.Name
         ' Column 0 is the surname, 1 the department and 2 the phone; Name holds the RDN.
-        txtFamily.Text = oRDN.SubItems.Item(0).Text
-        txtDepartment.Text = oRDN.SubItems.Item(1).Text
-        txtTelephone.Text = oRDN.SubItems.Item(2).Text
+        txtFamily.Text = oRDN.SubItems.Item(LV_ITEM_FAMI).Text
+        txtDepartment.Text = oRDN.SubItems.Item(LV_ITEM_DEPA).Text
+        txtTelephone.Text = oRDN.SubItems.Item(LV_ITEM_TELE).Text
 
     End Sub
 
@@ -324,7 +324,7 @@ Partial Public Class frmMain
 
         Dim i As Integer
         ' Settings hold 201 slots, 0 to 200. Empty slots are skipped, so gaps are allowed.
-        For i = 0 To 200
+        For i = 0 To I_INI_MAX
             Dim sName As String = oSett.GetSett("Rdn" & i.ToString, "")
             If sName.Length = 0 Then Continue For
             ' People already on the permission list, and repeated names, are left out.
@@ -393,11 +393,11 @@ Partial Public Class frmMain
             Else
                 .ImageKey = IconGroupOrUser("", sRDN)
             End If
-            .SubItems.Item(0).Text = sFami
-            .SubItems.Item(1).Text = sDepa
-            .SubItems.Item(2).Text = sTele
+            .SubItems.Item(LV_ITEM_FAMI).Text = sFami
+            .SubItems.Item(LV_ITEM_DEPA).Text = sDepa
+            .SubItems.Item(LV_ITEM_TELE).Text = sTele
             ' The folder column is filled only for three-entry column arrays.
-            If sArrRdnCol.GetUpperBound(0) = 2 Then .SubItems.Item(3).Text = sFold
+            If sArrRdnCol.GetUpperBound(0) = 2 Then .SubItems.Item(LV_ITEM_FOLD).Text = sFold
             If bForeColorGray Then .ForeColor = Color.Gray
         End With
 
@@ -420,7 +420,7 @@ Partial Public Class frmMain
         Dim i As Integer
         ' The entry goes to whichever comes first: the first empty slot, or the slot whose name
         ' matches ignoring case under the current culture.
-        For i = 0 To 200
+        For i = 0 To I_INI_MAX
             Dim sName As String = oSett.GetSett("Rdn" & i.ToString, "")
             If sName.Length = 0 Then
                 oSett.SaveSett("Rdn" & i.ToString, sRdn)
@@ -428,9 +428,9 @@ Partial Public Class frmMain
                 oSett.SaveSett("Dep" & i.ToString, sDepartment)
                 oSett.SaveSett("Tel" & i.ToString, sTelephone)
                 With oLI
-                    .SubItems.Item(0).Text = sFamily
-                    .SubItems.Item(1).Text = sDepartment
-                    .SubItems.Item(2).Text = sTelephone
+                    .SubItems.Item(LV_ITEM_FAMI).Text = sFamily
+                    .SubItems.Item(LV_ITEM_DEPA).Text = sDepartment
+                    .SubItems.Item(LV_ITEM_TELE).Text = sTelephone
                 End With
                 Exit Sub
             ElseIf sName.Equals(sRdn, StringComparison.CurrentCultureIgnoreCase) Then
@@ -438,9 +438,9 @@ Partial Public Class frmMain
                 oSett.SaveSett("Dep" & i.ToString, sDepartment)
                 oSett.SaveSett("Tel" & i.ToString, sTelephone)
                 With oLI
-                    .SubItems.Item(0).Text = sFamily
-                    .SubItems.Item(1).Text = sDepartment
-                    .SubItems.Item(2).Text = sTelephone
+                    .SubItems.Item(LV_ITEM_FAMI).Text = sFamily
+                    .SubItems.Item(LV_ITEM_DEPA).Text = sDepartment
+                    .SubItems.Item(LV_ITEM_TELE).Text = sTelephone
                 End With
                 Exit Sub
             End If

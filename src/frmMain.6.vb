@@ -102,7 +102,7 @@ StartRefresh:
 
         ' Row 0 holds the account name and row 1 the value used as sInFolder. Readers stop at the
         ' first Nothing in row 0.
-        ReDim gArrUsers(1, MAX_USERS)   'Выделение памяти больше необходимого, чтобы потом не делать перевыделение
+        ReDim gArrUsers(I_RDN_FOLD, MAX_USERS)   'Выделение памяти больше необходимого, чтобы потом не делать перевыделение
         GetPermissions(arrDirs, gArrFolds, gArrFiles, " /T ", Me.mbModeFiles, lblStatus, bPermFromMiviRio, True)   'Заполнение массива папок и пользователей
 
         Me.lblFoldersCount.Text = FoldsOrFilesCount("Папок — ", gArrFolds)
@@ -291,26 +291,26 @@ EndOfSub:
         End If
 
         For i = 0 To MAX_USERS
-            If gArrUsers(0, i) Is Nothing Then : Exit For
+            If gArrUsers(I_RDN_NAME, i) Is Nothing Then : Exit For
             End If
 
             iCountRDN += 1
 
-            If gArrUsers(0, i).ToUpper Like sCB Then
-                Dim sInFolder As String = gArrUsers(1, i)
+            If gArrUsers(I_RDN_NAME, i).ToUpper Like sCB Then
+                Dim sInFolder As String = gArrUsers(I_RDN_FOLD, i)
 
-                sIcon = Me.IconGroupOrUser(sInFolder, gArrUsers(0, i))
+                sIcon = Me.IconGroupOrUser(sInFolder, gArrUsers(I_RDN_NAME, i))
 
                 If Not arrGup Is Nothing Then
                     sPerm = ""
 
                     ' arrGup is walked by column: row 0 is the account name, row 2 its permission.
                     For j = 0 To arrGup.GetUpperBound(1)
-                        If gArrUsers(0, i).Equals(arrGup(0, j)) Then
+                        If gArrUsers(I_RDN_NAME, i).Equals(arrGup(I_USER, j)) Then
                             ' The "fold_" and "file_" prefixes are stripped, so the icon key
                             ' becomes the base icon, "_" and the bare permission code.
-                            sIcon &= cs & arrGup(2, j).Replace("fold_", "").Replace("file_", "")
-                            sPerm = arrGup(2, j)
+                            sIcon &= cs & arrGup(I_PERM, j).Replace("fold_", "").Replace("file_", "")
+                            sPerm = arrGup(I_PERM, j)
 
                             Exit For
                         End If
@@ -328,17 +328,17 @@ EndOfSub:
 
 
                         Case PERM_F
-                            sPerm = "0"
+                            sPerm = SYM_0
                         Case PERM_C
-                            sPerm = "1"
+                            sPerm = SYM_1
                         Case PERM_W
-                            sPerm = "2"
+                            sPerm = SYM_2
                         Case PERM_R
-                            sPerm = "3"
+                            sPerm = SYM_3
                         Case PERM_N
-                            sPerm = "4"
+                            sPerm = SYM_4
                         Case PERM_E
-                            sPerm = "5"
+                            sPerm = SYM_5
 
                     End Select
 
@@ -348,19 +348,19 @@ EndOfSub:
                 ' папках (в массиве прав), либо это одна из системных учетных записей
                 If Not sIcon Like "*_E" Or Me.mbShowUsersAll Then
                     ' Поиск фамилии пользователя в массиве пользователей
-                    Dim sFamily As String = FamilyByRDN(gArrUsers(0, i))
-                    Dim sDeparts As String = DepartmentByRDN(gArrUsers(0, i))
-                    Dim sTelephone As String = TelephoneByRDN(gArrUsers(0, i))
+                    Dim sFamily As String = FamilyByRDN(gArrUsers(I_RDN_NAME, i))
+                    Dim sDeparts As String = DepartmentByRDN(gArrUsers(I_RDN_NAME, i))
+                    Dim sTelephone As String = TelephoneByRDN(gArrUsers(I_RDN_NAME, i))
 
                     If Me.lvRdn0.Items.Count > 0 Then
                         ' The account's own row is found by its name, the item key. A match only
                         ' gets its icon updated, so an account already shown is not added again.
-                        itFam = Me.lvRdn0.Items.Item(gArrUsers(0, i))
+                        itFam = Me.lvRdn0.Items.Item(gArrUsers(I_RDN_NAME, i))
                     Else : itFam = Nothing
                     End If
 
                     If itFam Is Nothing Then
-                        Call ListViewItemAdd(Me.lvRdn0, mArrRdn0Col, sIcon, gArrUsers(0, i), sFamily, sDeparts, sTelephone, sInFolder, False)
+                        Call ListViewItemAdd(Me.lvRdn0, mArrRdn0Col, sIcon, gArrUsers(I_RDN_NAME, i), sFamily, sDeparts, sTelephone, sInFolder, False)
                     Else
                         itFam.ImageKey = sIcon
                     End If
@@ -369,13 +369,13 @@ EndOfSub:
                     Try
                         ' Items.Item by key returns Nothing for a missing key. The resulting
                         ' exception is swallowed, so absent accounts are ignored.
-                        Me.lvRdn0.Items.Item(gArrUsers(0, i)).Remove()
+                        Me.lvRdn0.Items.Item(gArrUsers(I_RDN_NAME, i)).Remove()
                     Catch ex As Exception
                     End Try
                 End If
             Else
                 Try
-                    Me.lvRdn0.Items.Item(gArrUsers(0, i)).Remove()
+                    Me.lvRdn0.Items.Item(gArrUsers(I_RDN_NAME, i)).Remove()
                 Catch ex As Exception
                 End Try
             End If

@@ -112,11 +112,11 @@ Module modPerm
     Public giFoldsCount As Integer = 0
     Public giFilesCount As Integer = 0
 
-    Public gArrUsers(I_RDN_FOLD, 1000) As String
-    Dim mPathUserPerm(I_RDN_FOLD, 1000) As String
+    Public gArrUsers(I_RDN_FOLD, MAX_USERS) As String
+    Dim mPathUserPerm(I_RDN_FOLD, MAX_USERS) As String
 
-    Public gArrFolds(1000000) As clsEntry
-    Public gArrFiles(1000000) As clsEntry
+    Public gArrFolds(MAX_FOLDS) As clsEntry
+    Public gArrFiles(MAX_FILES) As clsEntry
 
     Public oTextEncodind As System.Text.Encoding = System.Text.Encoding.Default
 
@@ -135,8 +135,8 @@ Module modPerm
 
         ' Both buffers are recreated on each call. More than 1,000,001 folders or files overflows
         ' the index.
-        ReDim arrFold(1000000)
-        ReDim arrFile(1000000)
+        ReDim arrFold(MAX_FOLDS)
+        ReDim arrFile(MAX_FILES)
         If ExitSub(ObjectIsEmpty(arrPath, ""), lblStatus) Then Exit Sub
         Dim iFoldsCount As Integer = 0
         Dim iFilesCount As Integer = 0
@@ -619,9 +619,9 @@ Module modPerm
 
             For j As Integer = 0 To arrGroupOrUserPerm.GetUpperBound(1)
                 Dim sbUserOrGroup As New System.Text.StringBuilder(
-                    If(arrGroupOrUserPerm(0, j).IndexOf(" ") > 0,
-                    """" & arrGroupOrUserPerm(0, j) & """",
-                             arrGroupOrUserPerm(0, j)))
+                    If(arrGroupOrUserPerm(I_USER, j).IndexOf(" ") > 0,
+                    """" & arrGroupOrUserPerm(I_USER, j) & """",
+                             arrGroupOrUserPerm(I_USER, j)))
                 ' An entry's own rights carry their "fold_"/"file_" prefix, which the utility does not take.
                 Dim sbPerm As New System.Text.StringBuilder(arrGroupOrUserPerm(I_PERM, j).Replace(FOLD_, "").Replace(FILE_, ""))
 
@@ -684,7 +684,7 @@ Module modPerm
 
         ' Rows follow I_RDN_NAME, I_RDN_FOLD and I_PERM (name, domain, rights), and rights carry
         ' sPref, e.g. "fold_F". At most 1001 pairs fit.
-        Dim arrGroupUserPerms(I_MAX, 1000) As String
+        Dim arrGroupUserPerms(I_MAX, MAX_USERS) As String
         Dim jFold As Integer = 0
 
         Dim jUserPerm As Integer = 0 ' Количество найденных и записанных пар Пользователь/Право_Доступа
@@ -729,7 +729,7 @@ Module modPerm
                 If j = jUserPerm Then
                     ' Also records the name in the shared gArrUsers list (1001 slots,
                     ' case-sensitive). Once that list is full, new names are not recorded there.
-                    For j = 0 To 1000
+                    For j = 0 To MAX_USERS
                         If gArrUsers(I_RDN_NAME, j) Is Nothing Then
                             gArrUsers(I_RDN_NAME, j) = sbRdn.ToString
                             gArrUsers(I_RDN_FOLD, j) = sbDomain.ToString
@@ -760,7 +760,7 @@ Module modPerm
                         ' outer loop resumes on that line. More than 41 constants raises, and the
                         ' outer handler ends parsing with the pairs found so far.
                         jFold = 0
-                        Dim arrConstants(40) As String
+                        Dim arrConstants(MAX_PERMS) As String
                         For k As Integer = i + 1 To iUserPermMax
                             sRecord = arrUserPerm(k).Trim
                             If sRecord.Length > 0 Then
