@@ -102,7 +102,7 @@ Partial Public Class frmMain
         ' A path ending in a backslash, such as "D:\", is shown whole because GetFileName would
         ' return an empty string; otherwise only the last part shows, so "\\srv\share\Dept"
         ' becomes "Dept".
-        If mArrLastDir(0).LastIndexOf("\"c) = mArrLastDir(0).Length - 1 Then
+        If mArrLastDir(0).LastIndexOf(B_S) = mArrLastDir(0).Length - 1 Then
             lblTopFolder.Text = mArrLastDir(0)
         Else
             lblTopFolder.Text = Path.GetFileName(mArrLastDir(0))

@@ -133,9 +133,9 @@ Partial Public Class frmMain
 
         If mbFillingUsers Then Exit Sub
         If e.Item.Checked Then
-            e.Item.Font = New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold)
+            e.Item.Font = New Drawing.Font(MS_SANS_SERIF, 8, FontStyle.Bold)
         Else
-            e.Item.Font = New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular)
+            e.Item.Font = New Drawing.Font(MS_SANS_SERIF, 8, FontStyle.Regular)
         End If
         ' A lone checked item is also selected, which rechecks it through the selection handler.
         If 1 = lvRdn0.CheckedItems.Count Then _
@@ -239,7 +239,7 @@ Partial Public Class frmMain
                 ' Trimming first means toggling the check never stacks leading spaces.
                 .Text = CStr(IIf(.Checked, " ", "")) & .Text.Trim
                 .ForeColor = CType(IIf(.Checked, _
-                               Color.FromName("WindowText"), Color.Gray), Color)
+                               Color.FromName(WIN_TEXT), Color.Gray), Color)
                 ' The first item checked also becomes the selection.
                 If .Checked And .ListView.CheckedItems.Count = 1 Then _
                   .Selected = True
@@ -325,14 +325,14 @@ Partial Public Class frmMain
         Dim i As Integer
         ' Settings hold 201 slots, 0 to 200. Empty slots are skipped, so gaps are allowed.
         For i = 0 To I_INI_MAX
-            Dim sName As String = oSett.GetSett("Rdn" & i.ToString, "")
+            Dim sName As String = oSett.GetSett(KEY_RDN & i.ToString, "")
             If sName.Length = 0 Then Continue For
             ' People already on the permission list, and repeated names, are left out.
             If RdnIsExist(lvRdn0, sName) Then Continue For
             If RdnIsExist(lvRdn1, sName) Then Continue For
-            Dim sFam As String = oSett.GetSett("Fam" & i.ToString, "")
-            Dim sDep As String = oSett.GetSett("Dep" & i.ToString, "")
-            Dim sTel As String = oSett.GetSett("Tel" & i.ToString, "")
+            Dim sFam As String = oSett.GetSett(KEY_FAM & i.ToString, "")
+            Dim sDep As String = oSett.GetSett(KEY_DEP & i.ToString, "")
+            Dim sTel As String = oSett.GetSett(KEY_TEL & i.ToString, "")
             Dim oLI As ListViewItem = _
                             ListViewItemAdd(lvRdn1, mArrRdn1Col, , sName, sFam, sDep, sTel, , True)
         Next i
@@ -421,12 +421,12 @@ Partial Public Class frmMain
         ' The entry goes to whichever comes first: the first empty slot, or the slot whose name
         ' matches ignoring case under the current culture.
         For i = 0 To I_INI_MAX
-            Dim sName As String = oSett.GetSett("Rdn" & i.ToString, "")
+            Dim sName As String = oSett.GetSett(KEY_RDN & i.ToString, "")
             If sName.Length = 0 Then
-                oSett.SaveSett("Rdn" & i.ToString, sRdn)
-                oSett.SaveSett("Fam" & i.ToString, sFamily)
-                oSett.SaveSett("Dep" & i.ToString, sDepartment)
-                oSett.SaveSett("Tel" & i.ToString, sTelephone)
+                oSett.SaveSett(KEY_RDN & i.ToString, sRdn)
+                oSett.SaveSett(KEY_FAM & i.ToString, sFamily)
+                oSett.SaveSett(KEY_DEP & i.ToString, sDepartment)
+                oSett.SaveSett(KEY_TEL & i.ToString, sTelephone)
                 With oLI
                     .SubItems.Item(LV_ITEM_FAMI).Text = sFamily
                     .SubItems.Item(LV_ITEM_DEPA).Text = sDepartment
@@ -434,9 +434,9 @@ Partial Public Class frmMain
                 End With
                 Exit Sub
             ElseIf sName.Equals(sRdn, StringComparison.CurrentCultureIgnoreCase) Then
-                oSett.SaveSett("Fam" & i.ToString, sFamily)
-                oSett.SaveSett("Dep" & i.ToString, sDepartment)
-                oSett.SaveSett("Tel" & i.ToString, sTelephone)
+                oSett.SaveSett(KEY_FAM & i.ToString, sFamily)
+                oSett.SaveSett(KEY_DEP & i.ToString, sDepartment)
+                oSett.SaveSett(KEY_TEL & i.ToString, sTelephone)
                 With oLI
                     .SubItems.Item(LV_ITEM_FAMI).Text = sFamily
                     .SubItems.Item(LV_ITEM_DEPA).Text = sDepartment
@@ -476,13 +476,13 @@ Partial Public Class frmMain
 
     Private Sub RdnsCount(ByVal lvRdn As ListView)
 
-        Dim sb As New System.Text.StringBuilder("Пользователей — ")
+        Dim sb As New System.Text.StringBuilder(USERS)
         If lvRdn.CheckedItems.Count = 0 Then
             sb.Append("0")
         Else
             sb.Append(lvRdn.CheckedItems.Count.ToString)
         End If
-        sb.Append(" / ")
+        sb.Append(S1_SLASH_S1)
         ' lvRdn1 always ends with the blank add row, so that row is left out of the total: 5 rows
         ' show as "/ 4".
         If lvRdn Is lvRdn0 Then
@@ -512,11 +512,11 @@ Partial Public Class frmMain
                 ' Padding the text before switching to bold and trimming it after makes the tree
                 ' remeasure the label, so the wider bold text is not clipped.
                 e.Node.Text = e.Node.Text & StrDup(e.Node.Text.Length, " ")
-                e.Node.NodeFont = New Drawing.Font("Microsoft Sans Serif", e.Node.NodeFont.Size, FontStyle.Bold)
+                e.Node.NodeFont = New Drawing.Font(MS_SANS_SERIF, e.Node.NodeFont.Size, FontStyle.Bold)
                 e.Node.Text = e.Node.Text.TrimEnd
                 e.Node.ForeColor = Color.Black
             Else
-                e.Node.NodeFont = New Drawing.Font("Microsoft Sans Serif", e.Node.NodeFont.Size, FontStyle.Regular)
+                e.Node.NodeFont = New Drawing.Font(MS_SANS_SERIF, e.Node.NodeFont.Size, FontStyle.Regular)
                 ' An unchecked node at font size 8 is grayed; nodes of other sizes stay black.
                 If 8 = e.Node.NodeFont.Size Then
                     e.Node.ForeColor = Color.Gray
@@ -692,7 +692,7 @@ Partial Public Class frmMain
 
     Public Sub DeleteFoldersWithoutUsers()
 
-        StatusMessage(lblStatus, "Удаление папок без прав доступа...0")
+        StatusMessage(lblStatus, FOLDERS_DELETE & SYM_0)
 
         Dim iCount As Integer
         DeleteBranchesWithoutUser(tvFolds.Nodes.Item(0), iCount)
@@ -734,12 +734,12 @@ Partial Public Class frmMain
                 Dim sImageKeyOld As String = .ImageKey
                 ' The part after the last "_" is the collapsed/expanded suffix. With no "_", the
                 ' whole key is taken; an empty suffix falls back to SUFF_COLL.
-                Dim iPos As Integer = sImageKeyOld.LastIndexOf("_"c)
+                Dim iPos As Integer = sImageKeyOld.LastIndexOf(U_LINE)
                 Dim sSuff As String = sImageKeyOld.Substring(iPos + 1)
                 If sSuff.Length = 0 Then sSuff = SUFF_COLL
                 Dim sImageKey As String = ""
                 If 0 = sUser.Length Then
-                    sImageKey = "fold_"
+                    sImageKey = FOLD_
                 Else
                     ' Indexing the folder entry by user name gives that user's access letter. An
                     ' empty result means no access, and FOLD_E is used.
@@ -749,7 +749,7 @@ Partial Public Class frmMain
                     Else
                         sImageKey = sLetter
                     End If
-                    sImageKey = sImageKey & "_"
+                    sImageKey = sImageKey & U_LINE
                 End If
                 sImageKey = sImageKey & sSuff
                 If sImageKey.Length > 0 Then
@@ -758,7 +758,7 @@ Partial Public Class frmMain
                     ' expanded one.
                     .SelectedImageKey = (sImageKey.Replace(SUFF_COLL, SUFF_EXP))
                 Else
-                    .ImageKey = "fold_" & sSuff
+                    .ImageKey = FOLD_ & sSuff
                     .SelectedImageKey = FOLD_EXP
                 End If
 

@@ -98,15 +98,15 @@ StartRefresh:
         Me.btnExit.Enabled = False
 
         ' 4 Заполнение массива папок
-        Call modStart.StatusMessage(Me.lblStatus, "Пожалуйста, подождите! Идет чтение данных...")
+        Call modStart.StatusMessage(Me.lblStatus, WAIT_WHILE_READING)
 
         ' Row 0 holds the account name and row 1 the value used as sInFolder. Readers stop at the
         ' first Nothing in row 0.
         ReDim gArrUsers(I_RDN_FOLD, MAX_USERS)   'Выделение памяти больше необходимого, чтобы потом не делать перевыделение
-        GetPermissions(arrDirs, gArrFolds, gArrFiles, " /T ", Me.mbModeFiles, lblStatus, bPermFromMiviRio, True)   'Заполнение массива папок и пользователей
+        GetPermissions(arrDirs, gArrFolds, gArrFiles, FOR_ALL_SUBFOLDERS, Me.mbModeFiles, lblStatus, bPermFromMiviRio, True)   'Заполнение массива папок и пользователей
 
-        Me.lblFoldersCount.Text = FoldsOrFilesCount("Папок — ", gArrFolds)
-        Me.lblFilesCount.Text = FoldsOrFilesCount("Файлов — ", gArrFiles)
+        Me.lblFoldersCount.Text = FoldsOrFilesCount(FOLDERS, gArrFolds)
+        Me.lblFilesCount.Text = FoldsOrFilesCount(FILES, gArrFiles)
 
         ' 5 Заполняем список их названий, устанавливая чек на таймере
         Call FillingRdns0()   ' Заполнение списка пользователей
@@ -277,7 +277,6 @@ EndOfSub:
 
         Dim sIcon As String
         Dim sPerm As String
-        Const cs As Char = "_"c
 
         Dim sCB As String = Me.cboMaskUser.Text.ToUpper
         Dim iCountRDN As Integer = 0
@@ -309,7 +308,7 @@ EndOfSub:
                         If gArrUsers(I_RDN_NAME, i).Equals(arrGup(I_USER, j)) Then
                             ' The "fold_" and "file_" prefixes are stripped, so the icon key
                             ' becomes the base icon, "_" and the bare permission code.
-                            sIcon &= cs & arrGup(I_PERM, j).Replace("fold_", "").Replace("file_", "")
+                            sIcon &= U_LINE & arrGup(I_PERM, j).Replace(FOLD_, "").Replace(FILE_, "")
                             sPerm = arrGup(I_PERM, j)
 
                             Exit For
@@ -397,7 +396,7 @@ EndOfSub:
 
         ' The first match wins. Every branch but the last returns the same icon, so the order of
         ' the checks does not matter. Comparison is culture-aware and ignores case.
-        If sInFolder.Equals("BUILTIN", StringComparison.CurrentCultureIgnoreCase) Then
+        If sInFolder.Equals(BUILTIN_E, StringComparison.CurrentCultureIgnoreCase) Then
             Return ICON_GROUP
 
         ElseIf sRDN.Equals(USERS_R, StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
@@ -406,8 +405,8 @@ EndOfSub:
         ElseIf sRDN.Equals(GUESTS_R, StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
         ElseIf sRDN.Equals(GUESTS_E, StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
 
-        ElseIf sRDN.Equals("SYSTEM", StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
-        ElseIf sRDN.Equals("система", StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
+        ElseIf sRDN.Equals(SYSTEM_E, StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
+        ElseIf sRDN.Equals(SYSTEM_R, StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
 
         ElseIf sRDN.Equals(OWNER_R, StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
         ElseIf sRDN.Equals(OWNER_E, StringComparison.CurrentCultureIgnoreCase) Then : Return ICON_GROUP
@@ -448,17 +447,17 @@ EndOfSub:
             Me.txtDepartment.Text = ""
             Me.txtTelephone.Text = ""
 
-            Me.lblRdnsCount.Text = "Пользователей — "
+            Me.lblRdnsCount.Text = USERS
 
             Me.txtFolder.Text = ""
             Me.tvFolds.Nodes.Clear()
-            Me.lblFoldersCount.Text = "Папок — "
+            Me.lblFoldersCount.Text = FOLDERS
         End If
 
         If bFilesClear Then
             Me.txtFile.Text = ""
             Me.lvFiles.Items.Clear()
-            Me.lblFilesCount.Text = "Файлов — "
+            Me.lblFilesCount.Text = FILES
         End If
 
         Call modStart.StatusMessage(Me.lblStatus, "")

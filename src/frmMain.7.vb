@@ -151,10 +151,10 @@ Partial Public Class frmMain
         ' eight characters, or Substring throws. The letter "E" is passed on as an empty access
         ' type.
         Dim sTypeOfAccess As String = sender.Name.Substring(7, 1).ToUpper
-        If sTypeOfAccess.Equals("E") Then sTypeOfAccess = ""
+        If sTypeOfAccess.Equals(SYM_E) Then sTypeOfAccess = ""
         ' Any button whose name ends in "P" passes " /T " as the subfolder flag. All other buttons
         ' pass an empty string.
-        Dim sFlagSubfolders As String = IIf(sender.Name Like MSK_P, " /T ", "")
+        Dim sFlagSubfolders As String = IIf(sender.Name Like MSK_P, FOR_ALL_SUBFOLDERS, "")
         ' The wait cursor is set and the form repainted before the long SetPermissions call blocks
         ' the UI.
         Cursor = Cursors.WaitCursor
@@ -184,7 +184,7 @@ Partial Public Class frmMain
             If ObjectIsEmpty(oEntries, NOT_SELECTED_FILES) Then Return
         End If
         Dim sTypeOfAccess As String = sButtonName.Substring(7, 1).ToUpper
-        Dim sFlagSubfolders As String = IIf(sButtonName Like MSK_P, " /T ", "")
+        Dim sFlagSubfolders As String = IIf(sButtonName Like MSK_P, FOR_ALL_SUBFOLDERS, "")
         Cursor = Cursors.WaitCursor
         Refresh()
         SetPermissions(oEntries, sArrRDN, sTypeOfAccess, bFolder, sFlagSubfolders, mbModeFiles, lblStatus, True, False)
@@ -453,7 +453,7 @@ Partial Public Class frmMain
         mbShowFilesAll = oSett.GetSett(SHOW_ALL_FILES, "1").Equals("1")
         mbShowSubFold = oSett.GetSett(VIEW_SUBFOLDERS, "1").Equals("1")
         mbShowFiles = oSett.GetSett(SHOW_FILES, "1").Equals("1")
-        gbShowGrid = oSett.GetSett("ShowGrid", "0").Equals("1")
+        gbShowGrid = oSett.GetSett(SHOW_GRID, "0").Equals("1")
     End Sub
     Private Sub SelectRdns0(ByVal sArrRDN As String())
         ' All existing checks are cleared first. sArrRDN must not be Nothing, or GetUpperBound
@@ -512,7 +512,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub TopDirChange(ByVal sTopFold As String, ByVal bFillSubfolders As Boolean)
         oCbList.ComboBoxTextChange(sTopFold, cboLastDir, mArrLastDir, LAST_DIR, mbNotComboChanged)
-        If mArrLastDir(0).LastIndexOf("\"c) = mArrLastDir(0).Length - 1 Then
+        If mArrLastDir(0).LastIndexOf(B_S) = mArrLastDir(0).Length - 1 Then
             lblTopFolder.Text = mArrLastDir(0)
         Else
             lblTopFolder.Text = System.IO.Path.GetFileName(mArrLastDir(0))

@@ -43,7 +43,7 @@ Public Class frmOptions
 
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
         If mbShowGridChange Then
-            oSett.SaveSett("ShowGrid", IIf(mbNewShowGrid, "1", "0"))
+            oSett.SaveSett(SHOW_GRID, IIf(mbNewShowGrid, "1", "0"))
             gbShowGrid = mbNewShowGrid
             mbShowGridChange = False
             frmMain.lvFiles.GridLines = gbShowGrid

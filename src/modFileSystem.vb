@@ -31,9 +31,9 @@ Module modFileSystem
     ''' a blank line, then sText.
     ''' </summary>
     Public Sub MiviRioWriteAllText(ByVal sArg As String, ByVal sText As String)
-        Dim sb As New System.Text.StringBuilder("MiviRio ")
-        sb.Append(Date.Now.ToString).Append("  ")
-        sb.Append("cmd.exe").Append(" ").Append(sArg)
+        Dim sb As New System.Text.StringBuilder(BP_S1)
+        sb.Append(Date.Now.ToString).Append(S2)
+        sb.Append(CMD_EXE).Append(S1).Append(sArg)
         ' CR LF as in the listing itself, so the snapshot reader finds the blank line after the header.
         sb.Append(ControlChars.CrLf).Append(ControlChars.CrLf).Append(sText)
         Try

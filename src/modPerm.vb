@@ -153,7 +153,7 @@ Module modPerm
                 ' A snapshot starts with a "MiviRio " marker and a header that runs to the first
                 ' blank line; the listing follows. If the marker or the blank line is missing, no
                 ' data is reported.
-                iStartTxt = sAllText.IndexOf("MiviRio ")
+                iStartTxt = sAllText.IndexOf(BP_S1)
                 If iStartTxt > -1 Then
                     iStartTxt = sAllText.IndexOf(ControlChars.CrLf & ControlChars.CrLf)
                     If iStartTxt > 0 Then
@@ -197,10 +197,10 @@ Module modPerm
 
                 If arrPath(i) Is Nothing Then Continue For
 
-                StatusMessage(lblStatus, WAIT_WHILE_READING & "   " & arrPath(i))
+                StatusMessage(lblStatus, WAIT_WHILE_READING & S3 & arrPath(i))
                 ' The root is used to split the listing, and child entries are appended to it as
                 ' "\Sub", so it must not end with a backslash.
-                While arrPath(i)(arrPath(i).Length - 1).Equals("\"c)
+                While arrPath(i)(arrPath(i).Length - 1).Equals(B_S)
                     arrPath(i) = arrPath(i).Substring(0, arrPath(i).Length - 1)
                 End While
 
@@ -510,7 +510,7 @@ Module modPerm
         Dim arrFileNew() As clsEntry = Nothing
 
         Dim sArrPath() As String = {sPathFrom}
-        GetPermissions(sArrPath, arrFoldNew, arrFileNew, " /T ", True, lblStatus, False, False)
+        GetPermissions(sArrPath, arrFoldNew, arrFileNew, FOR_ALL_SUBFOLDERS, True, lblStatus, False, False)
 
         If arrFoldNew IsNot Nothing AndAlso arrFoldNew.Length > 0 Then
             lblCopy.Text = COPY_FOLDS
@@ -533,7 +533,7 @@ Module modPerm
 
             lblCopy.Text = SET_PERM_TO_FOLDS
             lblCopy.Refresh()
-            SetPermissions(arrFoldNew, Nothing, "", True, " /T ", True, Nothing, False, True)
+            SetPermissions(arrFoldNew, Nothing, "", True, FOR_ALL_SUBFOLDERS, True, Nothing, False, True)
         End If
 
         If arrFileNew IsNot Nothing AndAlso arrFileNew.Length > 0 Then
@@ -658,7 +658,7 @@ Module modPerm
                     SetNewFoldersPermissions(arrFoldNew)
                     ' Files are refreshed together with folders only when the change was recursive
                     ' (" /T ").
-                    If sForAllSubFolders.Equals(" /T ") Then
+                    If sForAllSubFolders.Equals(FOR_ALL_SUBFOLDERS) Then
                         frmMain.SetFilesNewPermissions(arrFileNew, sArrRDN(0))
                     End If
                 Else
@@ -670,7 +670,7 @@ Module modPerm
         If bAddGroupOrUser = False And bCopyWithPermissions = False Then
             If bFoldPermChange Then frmMain.FillingFoldersAfterUpdate(sArrRDN(0), sForAllSubFolders)
             ' Shows the number of visible file rows over the total loaded.
-            frmMain.lblFilesCount.Text = FILES & frmMain.lvFiles.Items.Count.ToString & " / " & (gArrFiles.GetUpperBound(0) + 1).ToString
+            frmMain.lblFilesCount.Text = FILES & frmMain.lvFiles.Items.Count.ToString & S1_SLASH_S1 & (gArrFiles.GetUpperBound(0) + 1).ToString
             frmMain.lvFiles.Sort()
 
             StatusMessage(lblStatus, "")
@@ -706,7 +706,7 @@ Module modPerm
                     MsgExcl("GetUsersAndPerms: " & ex.ToString)
                 End Try
 
-                Dim iPos As Integer = sUserGroup.LastIndexOf("\"c)
+                Dim iPos As Integer = sUserGroup.LastIndexOf(B_S)
                 Dim sbRdn As New System.Text.StringBuilder
                 Dim sbDomain As New System.Text.StringBuilder
 
@@ -889,10 +889,10 @@ ContinueFor:
     Public Sub FillingArrayRdnFam()
         Dim cou As Integer = 0
         Do
-            gsaRdnFam(I_INI_RDN, cou) = oSett.GetSett("Rdn" & cou.ToString, "")
-            gsaRdnFam(I_INI_FAM, cou) = oSett.GetSett("Fam" & cou.ToString, "")
-            gsaRdnFam(I_INI_DEP, cou) = oSett.GetSett("Dep" & cou.ToString, "")
-            gsaRdnFam(I_INI_TEL, cou) = oSett.GetSett("Tel" & cou.ToString, "")
+            gsaRdnFam(I_INI_RDN, cou) = oSett.GetSett(KEY_RDN & cou.ToString, "")
+            gsaRdnFam(I_INI_FAM, cou) = oSett.GetSett(KEY_FAM & cou.ToString, "")
+            gsaRdnFam(I_INI_DEP, cou) = oSett.GetSett(KEY_DEP & cou.ToString, "")
+            gsaRdnFam(I_INI_TEL, cou) = oSett.GetSett(KEY_TEL & cou.ToString, "")
             cou += 1
         Loop While cou <= I_INI_MAX
     End Sub
