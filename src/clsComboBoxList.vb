@@ -21,7 +21,7 @@ Public Class clsComboBoxList
 
         ' With slots {"C:\x","C:\y","C:\z"} and new text "C:\Y", the shift gives
         ' {"C:\Y","C:\x","C:\y"} and this call gives {"C:\Y","C:\x",""}.
-        RemoveRepitItems(arrItems)
+        RemoveRepeatItems(arrItems)
 
         cb.Items.Clear()
         For i As Int32 = 0 To arrItems.GetUpperBound(0)
@@ -64,7 +64,7 @@ Public Class clsComboBoxList
     ''' <summary>
     ''' Keeps the first occurrence and blanks later ones, ignoring case under the current culture.
     ''' </summary>
-    Sub RemoveRepitItems(ByRef arrItem() As String)
+    Sub RemoveRepeatItems(ByRef arrItem() As String)
         'проверка на повтор папки
         Dim iUBound As Int32 = arrItem.GetUpperBound(0)
         For i As Int32 = 0 To iUBound

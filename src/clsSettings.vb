@@ -45,10 +45,10 @@ Public Class clsSettings
         ' The API returns the number of characters copied without the closing null, so Substring
         ' drops the space padding. Values longer than 254 characters come back cut short, and
         ' sDefault is returned when the key or the file is missing.
-        Dim sFolderBrowser As String = Space(255)
+        Dim sBuffer As String = Space(255)
         Dim i As Integer
-        i = GetPrivateProfileString(SETTS, sKey, sDefault, sFolderBrowser, 255, gsFileINI)
-        Return sFolderBrowser.Substring(0, i)
+        i = GetPrivateProfileString(SETTS, sKey, sDefault, sBuffer, 255, gsFileINI)
+        Return sBuffer.Substring(0, i)
 
     End Function
 

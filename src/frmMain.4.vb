@@ -166,7 +166,7 @@ Partial Public Class frmMain
             If mbModeFoldsAndFiles Then
                 txtFolder.Text = sUser
                 txtFile.Text = CStr(IIf(mbShowFiles, sUser, ""))
-                FillinfFoldersAndFiles(mbShowFiles, True)
+                FillingFoldersAndFiles(mbShowFiles, True)
             End If
 
         End With
@@ -616,7 +616,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Public Sub FillinfFoldersAndFiles(ByRef bLvFilesUpdate As Boolean, Optional ByVal bUserChange As Boolean = False)
+    Public Sub FillingFoldersAndFiles(ByRef bLvFilesUpdate As Boolean, Optional ByVal bUserChange As Boolean = False)
         ' Заполняет Папки или Файлы для группы
         'bUserChange - означает что работаем дальше 
         ' только с изменением прав доступа

@@ -479,7 +479,7 @@ EndOfSub:
 
         Dim i As Integer
         Dim iFilesCount As Integer
-        Dim iUsers As Integer
+        Dim iFilesUBound As Integer
         Dim sFirstDirect As String
 
         Dim ndCur As TreeNode = Me.tvFolds.SelectedNode
@@ -489,7 +489,7 @@ EndOfSub:
         Dim sbStatus As New StringBuilder(100)
 
         Dim sCurRDN As String
-        Dim sUsers As String
+        Dim sFileExt As String
 
         Dim iNodeNameLen As Integer
 
@@ -497,7 +497,7 @@ EndOfSub:
 
         sCurRDN = ""
         iFilesCount = 0
-        iUsers = 0
+        iFilesUBound = 0
         sFirstDirect = ""
 
 #End Region
@@ -508,8 +508,7 @@ EndOfSub:
         If sFileMask.Length = 0 Then : sFileMask = "*"
         End If
 
-        ' This is the upper bound of gArrFiles, not a user count.
-        iUsers = gArrFiles.GetUpperBound(0)
+        iFilesUBound = gArrFiles.GetUpperBound(0)
         sFullPath = ndCur.Name
         ' The node path with one separator at its end, so a sibling that only starts with the same
         ' name does not count as below it.
@@ -546,7 +545,7 @@ EndOfSub:
 
             ' One slot per file, so the array cannot overflow. It is trimmed to the used length
             ' below.
-            ReDim Me.mlvItem(iUsers)
+            ReDim Me.mlvItem(iFilesUBound)
 
             If bModeFoldsAndFiles Then
                 ' Folder-and-file mode uses permission keys from ilIcon. The other mode uses
@@ -558,7 +557,7 @@ EndOfSub:
 
             If bModeFoldsAndFiles Then
 
-                For i = 0 To iUsers
+                For i = 0 To iFilesUBound
 
                     If gArrFiles(i).FileName.ToUpper Like sFileMask Then
                         ' A directory shorter than the node path can be neither the node nor under
@@ -600,7 +599,7 @@ EndOfSub:
                 Next i
 
             Else
-                For i = 0 To iUsers
+                For i = 0 To iFilesUBound
 
                     If Not gArrFiles(i).FileName.ToUpper Like sFileMask Then : Continue For
                     End If
@@ -614,7 +613,7 @@ EndOfSub:
 
                         ' The extension is used as the image key. A file with no extension gets
                         ' ICON_NO_EXT.
-                        sUsers = gArrFiles(i).FileExtension
+                        sFileExt = gArrFiles(i).FileExtension
 
                         Me.mlvItem(iFilesCount) = New ListViewItem
 
@@ -625,8 +624,8 @@ EndOfSub:
                             .Name = gArrFiles(i).FullPath
                             .Tag = i
 
-                            If sUsers.Length > 0 Then
-                                .ImageKey = sUsers
+                            If sFileExt.Length > 0 Then
+                                .ImageKey = sFileExt
                             Else : .ImageKey = ICON_NO_EXT
                             End If
                         End With ' Me.mlvItem(iFilesCount)

@@ -50,7 +50,7 @@ Partial Public Class frmMain
         oSett.SaveSett(SHOW_FILES, IIf(mbShowFiles, "1", "0"))
 
         If mbShowFiles Then
-            FillinfFoldersAndFiles(True, False)
+            FillingFoldersAndFiles(True, False)
             ' In folders-and-files mode the file text box mirrors the groups text.
             If mbModeFoldsAndFiles Then txtFile.Text = txtRdns.Text
         Else
@@ -189,7 +189,7 @@ Partial Public Class frmMain
         Refresh()
         SetPermissions(oEntries, sArrRDN, sTypeOfAccess, bFolder, sFlagSubfolders, mbModeFiles, lblStatus, True, False)
         For Each oEntry As clsEntry In oEntries
-            GetPermissios2(oEntry.FullPath, bFolder, sFlagSubfolders, sArrRDN(0))
+            GetPermissionsOfPath(oEntry.FullPath, bFolder, sFlagSubfolders, sArrRDN(0))
         Next
         tcRDN.SelectedIndex = 0
         lvRdn0.SelectedItems.Clear()
@@ -222,7 +222,7 @@ Partial Public Class frmMain
 
         ArrayCheckedRDN = sArr
     End Function
-    Public Sub GetPermissios2(ByVal pt As String, ByVal bFolder As Boolean, ByVal sForAllSubFolders As String, ByVal sRDN As String, Optional ByVal bReadFromMiviRio As Boolean = False)
+    Public Sub GetPermissionsOfPath(ByVal pt As String, ByVal bFolder As Boolean, ByVal sForAllSubFolders As String, ByVal sRDN As String, Optional ByVal bReadFromMiviRio As Boolean = False)
         Dim arrFolders() As clsEntry = Nothing
         Dim arrFiles() As clsEntry = Nothing
         Dim arrPath(0) As String
@@ -333,17 +333,17 @@ Partial Public Class frmMain
     End Sub
     Public Sub ImageListAddIcon(ByRef ffn As String)
         Dim sExt As String = System.IO.Path.GetExtension(ffn)
-        Dim Handle As Integer
+        Dim hIcon As Integer
         Dim icExt As Icon
         ' Icons are keyed by extension without the dot, for example "report.txt" gives "txt". Each
         ' extension is fetched only once.
         If sExt.Length > 0 Then
             sExt = sExt.Substring(1)
             If Not milIcon.Images.ContainsKey(sExt) Then
-                Handle = GetIconHandle(ffn)
+                hIcon = GetIconHandle(ffn)
                 ' A handle of zero or less falls back to the ICON_NOT_FOUND image.
-                If Handle > 0 Then
-                    icExt = Icon.FromHandle(Handle)
+                If hIcon > 0 Then
+                    icExt = Icon.FromHandle(hIcon)
                     milIcon.Images.Add(sExt, icExt)
                 Else
                     milIcon.Images.Add(sExt, ilIcon.Images.Item(ICON_NOT_FOUND))
@@ -404,8 +404,8 @@ Partial Public Class frmMain
                 End Try
             End If
         Next i
-        ' Repeated folder entries are passed to oCbList.RemoveRepitItems after loading.
-        oCbList.RemoveRepitItems(mArrLastDir)
+        ' Repeated folder entries are passed to oCbList.RemoveRepeatItems after loading.
+        oCbList.RemoveRepeatItems(mArrLastDir)
 
         For i = 0 To mArrMaskUser.GetUpperBound(0)
             sRes.Remove(0, sRes.Length)
@@ -417,7 +417,7 @@ Partial Public Class frmMain
                 mArrMaskUser(i) = CStr(IIf(sRes.Length > 0, sRes.ToString, "*"))
             End If
         Next i
-        oCbList.RemoveRepitItems(mArrMaskUser)
+        oCbList.RemoveRepeatItems(mArrMaskUser)
 
         For i = 0 To mArrMaskFolder.GetUpperBound(0)
             sRes.Remove(0, sRes.Length)
@@ -428,7 +428,7 @@ Partial Public Class frmMain
                 mArrMaskFolder(i) = CStr(IIf(sRes.Length > 0, sRes.ToString, "*"))
             End If
         Next i
-        oCbList.RemoveRepitItems(mArrMaskFolder)
+        oCbList.RemoveRepeatItems(mArrMaskFolder)
 
         For i = 0 To mArrMaskFile.GetUpperBound(0)
             sRes.Remove(0, sRes.Length)
@@ -439,7 +439,7 @@ Partial Public Class frmMain
                 mArrMaskFile(i) = CStr(IIf(sRes.Length > 0, sRes.ToString, "*"))
             End If
         Next i
-        oCbList.RemoveRepitItems(mArrMaskFile)
+        oCbList.RemoveRepeatItems(mArrMaskFile)
 
         msWindowSize = oSett.GetSett(WINDOW_SIZE, "")
         ' Each flag is stored as "1" or "0". Anything other than "1" reads as False.

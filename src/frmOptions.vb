@@ -18,7 +18,7 @@ Public Class frmOptions
         If gbIni Then
             mbRunFromMenu = False
         Else
-            mbRunFromMenu = IsRunPravdosFromConextMenu()
+            mbRunFromMenu = IsRunPravdosFromContextMenu()
         End If
         chkRunFromMenu.Checked = mbRunFromMenu
         btnApplyEnabled()

@@ -21,7 +21,7 @@ Module modFileSystem
         Dim sb As New System.Text.StringBuilder
         sb.Append(sText)
         Try
-            File.AppendAllText(gffnMiviRio, sb.ToString, oTextEncodind)
+            File.AppendAllText(gffnMiviRio, sb.ToString, oTextEncoding)
         Catch ex As Exception
         End Try
     End Sub
@@ -37,7 +37,7 @@ Module modFileSystem
         ' CR LF as in the listing itself, so the snapshot reader finds the blank line after the header.
         sb.Append(ControlChars.CrLf).Append(ControlChars.CrLf).Append(sText)
         Try
-            File.WriteAllText(gffnMiviRio, sb.ToString, oTextEncodind)
+            File.WriteAllText(gffnMiviRio, sb.ToString, oTextEncoding)
         Catch ex As Exception
         End Try
     End Sub

@@ -118,7 +118,7 @@ Module modPerm
     Public gArrFolds(MAX_FOLDS) As clsEntry
     Public gArrFiles(MAX_FILES) As clsEntry
 
-    Public oTextEncodind As System.Text.Encoding = System.Text.Encoding.Default
+    Public oTextEncoding As System.Text.Encoding = System.Text.Encoding.Default
 
     ''' <summary>
     ''' Reads listings live for each path, or from the snapshot file when bPermFromBP is set; bToBP
@@ -145,7 +145,7 @@ Module modPerm
             If Not FileExists(gffnMiviRio) Then
                 MsgExcl("Не доступен файл" & ControlChars.CrLf & gffnMiviRio) : Exit Sub
             Else
-                Dim sAllText As String = File.ReadAllText(gffnMiviRio, oTextEncodind)
+                Dim sAllText As String = File.ReadAllText(gffnMiviRio, oTextEncoding)
                 Dim iStartPerm As Integer = -1, iStartTxt As Integer = -1
 
                 Dim sHead As String = ""

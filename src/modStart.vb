@@ -308,10 +308,10 @@ Module modStart
         End Try
         ' True whenever no entry matching this executable remains, including an entry that points
         ' to another path.
-        Return Not IsRunPravdosFromConextMenu()
+        Return Not IsRunPravdosFromContextMenu()
     End Function
 
-    Public Function IsRunPravdosFromConextMenu() As Boolean
+    Public Function IsRunPravdosFromContextMenu() As Boolean
         '       Проверка наличия пункта контекстного меню БрагинПравдос...
         Dim sCommand As String = """" & gsAppPath & """" & S_PROC_1
         Dim sReturnedCommand As String

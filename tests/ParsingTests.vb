@@ -39,7 +39,7 @@ Public Class ParsingTests
             sb.Append(sPath).Append(" DOM\u:").Append(sFlags).Append("F").Append(vbCrLf)
             sb.Append(New String(" "c, sPath.Length + 1)).Append("Everyone:").Append(sFlags).Append("R").Append(vbCrLf).Append(vbCrLf)
         Next
-        File.WriteAllText(gffnMiviRio, sb.ToString, oTextEncodind)
+        File.WriteAllText(gffnMiviRio, sb.ToString, oTextEncoding)
         Dim oFolds() As clsEntry = Nothing, oFiles() As clsEntry = Nothing
 
         GetPermissions({sTopDir}, oFolds, oFiles, " /T ", True, Nothing, True, False)

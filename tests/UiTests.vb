@@ -27,7 +27,7 @@ Public Class UiTests
 
         ' An unset slot is passed over when later repeats are blanked.
         Dim sSlots() As String = {sTopDir, Nothing, sTopDir.ToUpper}
-        Call New clsComboBoxList().RemoveRepitItems(sSlots)
+        Call New clsComboBoxList().RemoveRepeatItems(sSlots)
         Assert.Equal({sTopDir, Nothing, ""}, sSlots)
     End Sub
 
@@ -151,7 +151,7 @@ Public Class UiTests
         Using oKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\shell\MiviRio\Command")
             Assert.Equal("""" & gsAppPath & """ %1", oKey.GetValue(""))
         End Using
-        Assert.True(IsRunPravdosFromConextMenu())
+        Assert.True(IsRunPravdosFromContextMenu())
         Assert.True(DeletePravdosFromContextMenu())
     End Sub
 
