@@ -17,8 +17,6 @@ Public Class clsSettings
             ByVal nSize As Integer, _
             <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
-    Private Const SETTS As String = "Settings"
-
     ''' <summary>
     ''' gbIni, set once in Main, chooses the store. Both stores use the section "Settings"; the
     ''' registry store sits under the VB program settings of gsAppName.

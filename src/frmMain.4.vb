@@ -333,14 +333,12 @@ Partial Public Class frmMain
             Dim sFam As String = oSett.GetSett(KEY_FAM & i.ToString, "")
             Dim sDep As String = oSett.GetSett(KEY_DEP & i.ToString, "")
             Dim sTel As String = oSett.GetSett(KEY_TEL & i.ToString, "")
-            Dim oLI As ListViewItem = _
-                            ListViewItemAdd(lvRdn1, mArrRdn1Col, , sName, sFam, sDep, sTel, , True)
+            ListViewItemAdd(lvRdn1, mArrRdn1Col, , sName, sFam, sDep, sTel, , True)
         Next i
 
         ' The blank ICON_USER_PLUS row is the entry for adding a person. Because it is always
         ' present, item 0 exists after sorting.
-        Dim oI As ListViewItem = _
-           ListViewItemAdd(lvRdn1, mArrRdn1Col, ICON_USER_PLUS, , , , , , True)
+        ListViewItemAdd(lvRdn1, mArrRdn1Col, ICON_USER_PLUS, , , , , , True)
 
         lvRdn1.Sort()
 
@@ -765,10 +763,8 @@ Partial Public Class frmMain
                 FolderFont(oNode)
 
                 iCount += 1
-                ' iCount / 20 equals iCount \ 20 only for multiples of 20, so progress is shown at
-                ' 20, 40, 60 and so on.
-                Dim iMod As Double = iCount / 20
-                If iMod = iCount \ 20 Then
+                ' Progress is shown at 20, 40, 60 and so on.
+                If iCount Mod 20 = 0 Then
                     StatusMessage(lblStatus, FOLDERS_ACCESS & iCount.ToString)
                 End If
                 If .FirstNode IsNot Nothing Then PaintNodes(.FirstNode, sUser, , , iLevel + 1, iCount)

@@ -319,10 +319,8 @@ Partial Public Class frmMain
                     End If
                 End With
             End If
-            ' i / 20 is a Double and CInt rounds it, so the two are equal only when i is a
-            ' multiple of 20. For example, i = 40 gives 2 = 2, while i = 30 gives 1.5 against 2.
-            ' The status text is therefore refreshed on files 0, 20, 40 and so on.
-            If i / 20 = CInt(i / 20) Then StatusMessage(lblStatus, FILES_ACCESS & i.ToString & sCountFiles)
+            ' The status text is refreshed on files 0, 20, 40 and so on.
+            If i Mod 20 = 0 Then StatusMessage(lblStatus, FILES_ACCESS & i.ToString & sCountFiles)
         Next i
         ' After the loop, i is one past the last index, so i - 1 is the last index shown. For 45
         ' files this reads "44/45".

@@ -143,7 +143,7 @@ Partial Public Class frmMain
     Const FOLDERS_DELETE As String = "Удаление папок без прав доступа..."
     ''' <summary>
     ''' Appended to a base key to form its disabled variant. For example, "perm_F" &amp; SUFF_DIS
-    ''' gives "perm_F", which must equal PERM_F_DIS exactly.
+    ''' gives "perm_F_dis", which must equal PERM_F_DIS exactly.
     ''' </summary>
     Const SUFF_DIS As String = "_dis"
 

@@ -18,10 +18,8 @@ Module modFileSystem
     End Function
 
     Public Sub MiviRioAppendAllText(ByVal sText As String)
-        Dim sb As New System.Text.StringBuilder
-        sb.Append(sText)
         Try
-            File.AppendAllText(gffnMiviRio, sb.ToString, oTextEncoding)
+            File.AppendAllText(gffnMiviRio, sText, oTextEncoding)
         Catch ex As Exception
         End Try
     End Sub

@@ -245,8 +245,7 @@ Module modPerm
                     ' Standard error is drained in the background, so many error lines cannot fill
                     ' its pipe and stop the utility before its listing ends.
                     .BeginErrorReadLine()
-                    Dim clsResult As System.IO.StreamReader = .StandardOutput
-                    Dim sResult As String = clsResult.ReadToEnd
+                    Dim sResult As String = .StandardOutput.ReadToEnd
                     ' Only the first path passes its command line on; later paths pass an empty
                     ' string. The snapshot is therefore overwritten once with this header and the
                     ' other listings are appended. The snapshot loader parses this same header
@@ -417,8 +416,8 @@ Module modPerm
                     f += 1
             End Select
 
-            ' True when i is a multiple of 25, so the status bar is redrawn every 25 blocks.
-            If i / 25 = i \ 25 Then
+            ' The status bar is redrawn every 25 blocks.
+            If i Mod 25 = 0 Then
                 sbStatus.Remove(0, sbStatus.Length).Append(OBRABOTKA_DATA)
                 sbStatus.Append(FOLDERS).Append(d)
                 If bModeFiles Then sbStatus.Append(" ").Append(FILES).Append(f)

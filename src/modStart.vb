@@ -291,11 +291,10 @@ Module modStart
 
     '   Иконка папки или файла
     Public Function GetIconHandle(ByRef ffn As String) As Integer
-        Dim r As Integer
         Dim FI As SHFILEINFO
         FI = New SHFILEINFO()
         ' Asks only for the small icon. When the call fails, hIcon stays 0.
-        r = SHGetFileInfo(ffn, 0, FI, Len(FI), SHGFI_ICON + SHGFI_SMALLICON)
+        SHGetFileInfo(ffn, 0, FI, Len(FI), SHGFI_ICON + SHGFI_SMALLICON)
         Return FI.hIcon
     End Function
 
@@ -402,7 +401,6 @@ Module modStart
     End Function
 
     Public Sub ShowProps(ByVal pt As String, ByVal OwnerhWnd As Integer)
-        Dim result As Integer
         Dim SEI As SHELLEXECUTEINFO
 
         SEI.cbSize = Len(SEI)
@@ -422,7 +420,7 @@ Module modStart
         SEI.hInstApp = 0
         SEI.lpIDList = 0
 
-        result = ShellExecuteEX(SEI)
+        ShellExecuteEX(SEI)
 
     End Sub
 
