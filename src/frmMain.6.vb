@@ -24,7 +24,7 @@ Partial Public Class frmMain
 
         arrDirs(0) = Me.mArrLastDir(0)              'Верхний холдер
 
-        If Me.lblStatus.Text.Equals(Me.CHECK_SUBFOLDS) AndAlso Me.tvFolds.Nodes.Count > 0 Then
+        If Me.lblStatus.Text.Equals(CHECK_SUBFOLDS) AndAlso Me.tvFolds.Nodes.Count > 0 Then
             ' GetNodeCount(True) counts nodes at every depth, including the top one, so there are
             ' more slots than direct children. Unchecked children leave Nothing gaps, and the last
             ' slot is always Nothing.
@@ -151,11 +151,11 @@ EndOfSub:
 
         Me.Panel3.BackColor = Color.White
         If Me.mbModeFoldsAndFiles Then
-            Me.picFldOrGrp.Image = Me.ilIcon.Images.Item(Me.ICON_PERM_FOLDS)
-            Me.picFileOrUsr.Image = Me.ilIcon.Images.Item(Me.ICON_PERM_FILES)
+            Me.picFldOrGrp.Image = Me.ilIcon.Images.Item(ICON_PERM_FOLDS)
+            Me.picFileOrUsr.Image = Me.ilIcon.Images.Item(ICON_PERM_FILES)
         Else
-            Me.picFldOrGrp.Image = Me.ilIcon.Images.Item(Me.ICON_PERM_GROUP)
-            Me.picFileOrUsr.Image = Me.ilIcon.Images.Item(Me.ICON_PERM_USER)
+            Me.picFldOrGrp.Image = Me.ilIcon.Images.Item(ICON_PERM_GROUP)
+            Me.picFileOrUsr.Image = Me.ilIcon.Images.Item(ICON_PERM_USER)
         End If
 
 
@@ -232,7 +232,6 @@ EndOfSub:
         Me.SplitTop.Enabled = Not bAsControl
 
         Dim clrControl As Color = Color.FromName(COLOR_CONTROL)
-        Dim clrAsEnabled As Color
 
         ' Only the checked radio button in each pair is recolored: grey while refreshing, white
         ' after.
@@ -783,7 +782,7 @@ EndOfSub:
         End If
 
         ' Nodes are keyed by full path, so a root that already exists is not added twice.
-        If Me.tvFolds.Nodes.Item(gArrFolds(0).FullPath) Is Nothing Then : With Me.tvFolds.Nodes.Add(gArrFolds(0).FullPath, sbPath.ToString, Me.FOLD_COLL, Me.FOLD_EXP)
+        If Me.tvFolds.Nodes.Item(gArrFolds(0).FullPath) Is Nothing Then : With Me.tvFolds.Nodes.Add(gArrFolds(0).FullPath, sbPath.ToString, FOLD_COLL, FOLD_EXP)
                 .Name = gArrFolds(0).FullPath
                 .Tag = 0
             End With
@@ -814,7 +813,7 @@ EndOfSub:
 
                 Dim it As TreeNode = arrtvItem(0)
 
-                it = it.Nodes.Add(gArrFolds(i).FullPath, sbPath.ToString, Me.FOLD_COLL, Me.FOLD_EXP)
+                it = it.Nodes.Add(gArrFolds(i).FullPath, sbPath.ToString, FOLD_COLL, FOLD_EXP)
                 it.Name = gArrFolds(i).FullPath
                 it.Tag = i
 
@@ -845,7 +844,7 @@ ProgressStatus:
     Public Sub FillingSubfolders()
         Call Me.ItemsClear(True, True)
 
-        Dim ndTop As TreeNode = Me.tvFolds.Nodes.Add(mArrLastDir(0), Me.lblTopFolder.Text, Me.FOLD_COLL, Me.FOLD_EXP)
+        Dim ndTop As TreeNode = Me.tvFolds.Nodes.Add(mArrLastDir(0), Me.lblTopFolder.Text, FOLD_COLL, FOLD_EXP)
         Call Me.FolderFont(ndTop)
 
         Dim arrSubdirs() As String = ArraySubdirs(mArrLastDir(0))
@@ -855,7 +854,7 @@ ProgressStatus:
                 ' С отметкой chkOnlyFoldsAI в дерево попадают только проекты Autodesk Inventor
                 If Me.chkOnlyFoldsAI.Checked AndAlso Not IsInventorProject(sSubdir) Then : Continue For
                 End If
-                Call Me.FolderFont(ndTop.Nodes.Add(sSubdir, System.IO.Path.GetFileName(sSubdir), Me.FOLD_COLL, Me.FOLD_EXP))
+                Call Me.FolderFont(ndTop.Nodes.Add(sSubdir, System.IO.Path.GetFileName(sSubdir), FOLD_COLL, FOLD_EXP))
             Next
         End If
         ndTop.Expand()
